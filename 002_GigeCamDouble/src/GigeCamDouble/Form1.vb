@@ -52,6 +52,10 @@ Public Class Form1
     '二的数据
     Dim pTwoData As Byte()
 
+    '插值后的数据
+    Dim pOneRgb As Byte()
+    Dim pTwoRgb As Byte()
+
     '是否插值
     Dim bOneBayer As Boolean
     Dim bTwoBayer As Boolean
@@ -122,6 +126,32 @@ Public Class Form1
         bDraw = True
         Return True
     End Function
+
+    '
+    '函数名:GrabImage
+    '函数说明:取一帧并绘制, 绘制句柄每帧创建并释放, 插值切换在下一帧生效
+    '参数：Camera 相机
+    '参数：pData 原始数据, pRgb 插值后的数据
+    '参数：Pattern bayer类型
+    Private Sub GrabImage(ByVal Camera As IRCLR.FTIRClrInterface, ByRef hDraw As IntPtr, ByRef bDraw As Boolean, ByVal bBayer As Boolean, _
+                          ByVal hWnd As IntPtr, ByVal pData As Byte(), ByVal pRgb As Byte(), ByVal Width As Integer, ByVal Height As Integer, _
+                          ByVal Pattern As FC_BAYER_PATTERN)
+        If 0 <> Camera.FT_GetBuffer(pData, Width * Height) Then
+            Return
+        End If
+
+        If DrawImage(hDraw, bDraw, bBayer, hWnd, Width, Height) Then
+            If bBayer Then
+                Raw2Rgb.FC_Raw2Rgb(pRgb, pData, Width, Height, Pattern, BAYER_ARITHMETIC.ARITH_AVERAGE_NEIGHBER)
+                DrawUtil.FD_DrawImage(hDraw, pRgb, Width * Height * 3, 0, 0, Width, Height)
+            Else
+                DrawUtil.FD_DrawImage(hDraw, pData, Width * Height, 0, 0, Width, Height)
+            End If
+            DrawUtil.FD_ReleaseDraw(hDraw)
+            hDraw = IntPtr.Zero
+            bDraw = False
+        End If
+    End Sub
 
     ''' <summary>
     ''' Caller owns the returned block and must free it with FreeHGlobal. The structure is written
@@ -198,6 +228,41 @@ Public Class Form1
 
         TimerCamOne.Enabled = False
         TimerCamTwo.Enabled = False
+    End Sub
+
+    ''' <summary>
+    ''' 关闭时停止采集并关闭相机; a camera that 停止采集 stopped is still open and is closed too.
+    ''' </summary>
+    Private Sub Form1_FormClosed(ByVal sender As System.Object, ByVal e As FormClosedEventArgs)
+        If bOneOpen Then
+            CameraOne.FT_StopCapture()
+            CameraOne.FT_CloseCamera()
+            bOneCapture = False
+            bOneOpen = False
+            CameraOne.FT_RefreshCameraList(False)
+            TimerCamOne.Enabled = False
+        End If
+        DrawUtil.FD_ReleaseDraw(hOneDraw)
+        hOneDraw = IntPtr.Zero
+
+        If bTwoOpen Then
+            CameraTwo.FT_StopCapture()
+            CameraTwo.FT_CloseCamera()
+            bTwoCapture = False
+            bTwoOpen = False
+            CameraTwo.FT_RefreshCameraList(False)
+            TimerCamTwo.Enabled = False
+        End If
+        DrawUtil.FD_ReleaseDraw(hTwoDraw)
+        hTwoDraw = IntPtr.Zero
+    End Sub
+
+    Private Sub TimerCamOne_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        GrabImage(CameraOne, hOneDraw, bOneDraw, bOneBayer, ImageOne.Handle, pOneData, pOneRgb, CameraOneWidth, CameraOneHeight, fcBayerPattern1)
+    End Sub
+
+    Private Sub TimerCamTwo_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        GrabImage(CameraTwo, hTwoDraw, bTwoDraw, bTwoBayer, ImageTwo.Handle, pTwoData, pTwoRgb, CameraTwoWidth, CameraTwoHeight, fcBayerPattern2)
     End Sub
 
     '初始化一的一些的参数
@@ -342,6 +407,8 @@ Public Class Form1
 
         CameraOneWidth = iEbX(0)
         CameraOneHeight = iEbY(0)
+        ReDim pOneData(CameraOneWidth * CameraOneHeight)
+        ReDim pOneRgb(CameraOneWidth * CameraOneHeight * 3)
 
 
         ' Filter codes not listed leave the pattern as it was, which starts as FC_NOT_BAYER.
@@ -636,6 +703,8 @@ Public Class Form1
 
         CameraTwoWidth = iEbX(0)
         CameraTwoHeight = iEbY(0)
+        ReDim pTwoData(CameraTwoWidth * CameraTwoHeight)
+        ReDim pTwoRgb(CameraTwoWidth * CameraTwoHeight * 3)
 
         Select Case TwofcHardWare.Video.ucColorFilter
             Case IGFCAM.FC_COLOR_FILTER.FC_NOT_BAYER

@@ -27,4 +27,15 @@ Public Class DrawUtil
     Public Declare Ansi Sub FD_DrawActualImage Lib "DrawUtil.dll" (ByVal hDraw As Integer, ByVal pBits As Integer, ByVal nSize As Integer, ByVal nLeft As Integer, ByVal nTop As Integer)
 
 End Class
+
+Public Structure RECT
+    Public Left As Integer
+    Public Top As Integer
+    Public Right As Integer
+    Public Bottom As Integer
+End Structure
+
+Public Enum FD_FILE_TYPE
+    FD_FILE_BMP = 0
+End Enum
 End Namespace

@@ -36,6 +36,42 @@ Public Class Form1
         AddHandler TimerCam.Tick, AddressOf TimerCam_Tick
     End Sub
 
+    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        bCapture = False
+        bDraw = False
+        hDraw = IntPtr.Zero
+        bBayer = False
+        bOpenCamera = False
+        fcHardWare = New IGFCAM.FC_HARDWARE
+        TimerCam.Enabled = False
+        TimerRate.Enabled = False
+        nRate = 0
+
+        '创建相机接口
+        FTIRCamera = New IRCLR.FTIRClrInterface
+        FTIRCamera.FT_ResetCamera()
+        FTIRCamera.FT_RefreshCameraList(True)
+    End Sub
+
+    Private Sub FormClosedEventHandler(ByVal sender As System.Object, ByVal e As FormClosedEventArgs)
+        ' 关闭时停止采集并关闭相机; a camera stopped by 关闭相机 is still open and is closed too.
+        If bOpenCamera Then
+            FTIRCamera.FT_StopCapture()
+            FTIRCamera.FT_CloseCamera()
+            bCapture = False
+            bOpenCamera = False
+            FTIRCamera.FT_RefreshCameraList(False)
+        End If
+
+        If bDraw Then
+            DrawUtil.FD_ReleaseDraw(hDraw)
+            hDraw = IntPtr.Zero
+            bDraw = False
+        End If
+        TimerCam.Enabled = False
+        TimerRate.Enabled = False
+    End Sub
+
 
 #Region "函数定义"
     '**************************************************************************************************
@@ -444,6 +480,31 @@ Public Class Form1
     ''' Runs every 1000 ms, so the shown value is the count gathered since the previous tick, after
     ''' which it is cleared.
     ''' </summary>
+    ''' <summary>
+    ''' The draw surface is created and released for every frame, so a Bayer toggle, which changes
+    ''' the bit depth, takes effect on the next frame.
+    ''' </summary>
+    Private Sub TimerCam_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        '从相机帧缓冲中获取数据
+        If 0 <> FTIRCamera.FT_GetBuffer(pData, CameraWidth * CameraHeight) Then
+            Return
+        End If
+
+        If DrawImage(ImageOne.Handle, CameraWidth, CameraHeight) Then
+            If bBayer Then
+                Raw2Rgb.FC_Raw2Rgb(pRgb, pData, CameraWidth, CameraHeight, fcBayerPattern, BAYER_ARITHMETIC.ARITH_NEAREST_NEIGHBER)
+                DrawUtil.FD_DrawImage(hDraw, pRgb, CameraWidth * CameraHeight * 3, 0, 0, CameraWidth, CameraHeight)
+            Else
+                DrawUtil.FD_DrawImage(hDraw, pData, CameraWidth * CameraHeight, 0, 0, CameraWidth, CameraHeight)
+            End If
+            DrawUtil.FD_ReleaseDraw(hDraw)
+            hDraw = IntPtr.Zero
+            bDraw = False
+        End If
+        '帧率计数
+        nRate += 1
+    End Sub
+
     Private Sub TimerRate_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerRate.Tick
         TextRate.Text = nRate.ToString()
         nRate = 0

@@ -19,4 +19,17 @@ Public Class Raw2Rgb
     Public Declare Ansi Function FC_GetBayerBlueAvg Lib "Raw2Rgb.dll" (ByRef pData As String, ByVal nLeft As Integer, ByVal nTop As Integer, ByVal nWidth As Integer, ByVal nHeight As Integer, ByVal nImgWidth As Integer, ByVal nImgHeight As Integer, ByVal Pattern As FC_BAYER_PATTERN) As Single
 
 End Class
+
+Public Enum FC_BAYER_PATTERN
+    FC_NOT_BAYER = 0
+    FC_BAYER_RG = 1
+    FC_BAYER_GB = 2
+    FC_BAYER_GR = 3
+    FC_BAYER_BG = 4
+End Enum
+
+Public Enum BAYER_ARITHMETIC
+    ARITH_NEAREST_NEIGHBER = 0
+    ARITH_AVERAGE_NEIGHBER = 1
+End Enum
 End Namespace
