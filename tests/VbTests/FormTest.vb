@@ -98,9 +98,13 @@ Public MustInherit Class FormTest
         Return Read(Function() CType(Member(Name), Control).Enabled)
     End Function
 
-    ''' <summary>Waits for the next frame that DrawUtil writes for the control's window.</summary>
-    Protected Function NextFrame(ByVal Name As String) As Frame
+    ''' <summary>
+    ''' Waits for the next frame that DrawUtil writes for the control's window, after a click on
+    ''' Press when one is given.
+    ''' </summary>
+    Protected Function NextFrame(ByVal Name As String, Optional ByVal Press As String = Nothing) As Frame
         Dim Files As String() = FrameFiles(Name)
+        If Press IsNot Nothing Then Assert.Empty(Click(Press))
         Wait(Function() File.Exists(Files(0)) OrElse File.Exists(Files(1)))
         Return New Frame(File.ReadAllBytes(If(File.Exists(Files(0)), Files(0), Files(1))))
     End Function

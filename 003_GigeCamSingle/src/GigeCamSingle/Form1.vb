@@ -256,8 +256,8 @@ Public Class Form1
         CameraHeight = nH(0)
 
 
-        TBImageHeight.Text = nW(0).ToString()
-        TBImageWidth.Text = nH(0).ToString()
+        TBImageWidth.Text = nW(0).ToString()
+        TBImageHeight.Text = nH(0).ToString()
 
         ' ReDim sizes are upper bounds: for 640 x 480, pRgb holds 921,601 bytes (3 a pixel) and
         ' pData 307,201 (1 a pixel).
@@ -449,8 +449,8 @@ Public Class Form1
 #Region "相机属性"
     Private Sub BT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BT.Click
         GetFeature(IGFCAM.FC_PARAMTER.Shutter)
-        TBImageHeight.Text = CameraWidth.ToString()
-        TBImageWidth.Text = CameraHeight.ToString()
+        TBImageWidth.Text = CameraWidth.ToString()
+        TBImageHeight.Text = CameraHeight.ToString()
     End Sub
 
     Private Sub BTBayer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTBayer.Click
