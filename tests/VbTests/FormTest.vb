@@ -67,11 +67,14 @@ Public MustInherit Class FormTest
 
     ''' <summary>Clicks a button or check box as the mouse would.</summary>
     Protected Function Click(ByVal Name As String) As List(Of String)
-        Return Run(Sub()
-                       Dim C As Object = Member(Name)
-                       C.GetType().GetMethod("OnClick", Any, Nothing, New Type() {GetType(EventArgs)}, Nothing).Invoke(C, New Object() {EventArgs.Empty})
-                   End Sub)
+        Return Run(Sub() Press(Name))
     End Function
+
+    Private Sub Press(ByVal Name As String)
+        Dim C As Object = Member(Name)
+        If TypeOf C Is Control Then Assert.True(CType(C, Control).Enabled, Name & " is disabled")
+        C.GetType().GetMethod("OnClick", Any, Nothing, New Type() {GetType(EventArgs)}, Nothing).Invoke(C, New Object() {EventArgs.Empty})
+    End Sub
 
     Protected Function Type(ByVal Box As String, ByVal Value As Object, ByVal Button As String) As List(Of String)
         Run(Sub() CType(Member(Box), Control).Text = Value.ToString())
@@ -94,17 +97,32 @@ Public MustInherit Class FormTest
         Return Read(Function() CType(Member(Name), Control).Text)
     End Function
 
+    Protected Function Texts(ParamArray Names As String()) As String()
+        Return Array.ConvertAll(Names, AddressOf Text)
+    End Function
+
     Protected Function Enabled(ByVal Name As String) As Boolean
         Return Read(Function() CType(Member(Name), Control).Enabled)
     End Function
 
+    ''' <summary>Present flag, delay and duration of the strobe of the camera behind a form field.</summary>
+    Protected Function Strobe(ByVal Camera As String) As Integer()
+        Dim Values As Integer()() = {New Integer(0) {}, New Integer(0) {}, New Integer(0) {}}
+        Read(Function() CType(Member(Camera), IRCLR.FTIRClrInterface).FT_GetStrobe(Values(0), Values(1), Values(2)))
+        Return Array.ConvertAll(Values, Function(V) V(0))
+    End Function
+
     ''' <summary>
     ''' Waits for the next frame that DrawUtil writes for the control's window, after a click on
-    ''' Press when one is given.
+    ''' Button when one is given. The old frame goes in the same step on the form's thread as the
+    ''' click, so no frame drawn before the click counts.
     ''' </summary>
-    Protected Function NextFrame(ByVal Name As String, Optional ByVal Press As String = Nothing) As Frame
+    Protected Function NextFrame(ByVal Name As String, Optional ByVal Button As String = Nothing) As Frame
         Dim Files As String() = FrameFiles(Name)
-        If Press IsNot Nothing Then Assert.Empty(Click(Press))
+        Assert.Empty(Run(Sub()
+                             Array.ForEach(Files, AddressOf File.Delete)
+                             If Button IsNot Nothing Then Press(Button)
+                         End Sub))
         Wait(Function() File.Exists(Files(0)) OrElse File.Exists(Files(1)))
         Return New Frame(File.ReadAllBytes(If(File.Exists(Files(0)), Files(0), Files(1))))
     End Function
@@ -112,15 +130,14 @@ Public MustInherit Class FormTest
     ''' <summary>True when no frame reaches the control's window for half a second.</summary>
     Protected Function NoFrame(ByVal Name As String) As Boolean
         Dim Files As String() = FrameFiles(Name)
+        Run(Sub() Array.ForEach(Files, AddressOf File.Delete))
         Thread.Sleep(500)
         Return Not File.Exists(Files(0)) AndAlso Not File.Exists(Files(1))
     End Function
 
     Private Function FrameFiles(ByVal Name As String) As String()
         Dim Handle As Long = Read(Function() CType(Member(Name), Control).Handle.ToInt64())
-        Dim Files As String() = {Path.Combine(Frames, Handle & ".pgm"), Path.Combine(Frames, Handle & ".ppm")}
-        Array.ForEach(Files, AddressOf File.Delete)
-        Return Files
+        Return {Path.Combine(Frames, Handle & ".pgm"), Path.Combine(Frames, Handle & ".ppm")}
     End Function
 
     Protected Shared Sub Wait(ByVal Condition As Func(Of Boolean))

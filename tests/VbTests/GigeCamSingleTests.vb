@@ -10,10 +10,6 @@ Public Class GigeCamSingleTests
         MyBase.New(GetType(GigeCamSingle.Form1))
     End Sub
 
-    Private Function Boxes(ParamArray Names As String()) As String()
-        Return Array.ConvertAll(Names, AddressOf Text)
-    End Function
-
     <Fact>
     Public Sub StartOpensTheWindowWithACameraInterface()
         Assert.Equal("Form1", Form.Text)
@@ -23,8 +19,8 @@ Public Class GigeCamSingleTests
     <Fact>
     Public Sub OpenFillsTheBoxesFromTheCameraAndRestartsWithoutReopening()
         Assert.Empty(Click("BTOpenCamera"))
-        Assert.Equal({"1000", "100", "2", "10"}, Boxes("TBShutter", "TBGain", "TBDigital", "TBStrobe"))
-        Assert.Equal({"1", "10000", "1", "640", "480"}, Boxes("TBImageMin", "TBImageMax", "TBStepvalue", "TBImageWidth", "TBImageHeight"))
+        Assert.Equal({"1000", "100", "2", "10"}, Texts("TBShutter", "TBGain", "TBDigital", "TBStrobe"))
+        Assert.Equal({"1", "10000", "1", "640", "480"}, Texts("TBImageMin", "TBImageMax", "TBStepvalue", "TBImageWidth", "TBImageHeight"))
         Assert.Equal(640, NextFrame("ImageOne").Width)
 
         Assert.Empty(Click("BTCloseCamera"))
@@ -79,7 +75,7 @@ Public Class GigeCamSingleTests
         Assert.Equal({"参数范围错误！<1 - 10000>"}, Type("TBShutter", 10001, "BTShutter"))
         Assert.Equal({"参数范围错误!<10 - 400>"}, Type("TBGain", 9, "BTGain"))
         Assert.Equal({"参数范围错误！<0 - 4>"}, Type("TBDigital", 5, "BTDigital"))
-        Assert.Equal({"1000", "100", "2"}, Boxes("TBShutter", "TBGain", "TBDigital"))
+        Assert.Equal({"1000", "100", "2"}, Texts("TBShutter", "TBGain", "TBDigital"))
     End Sub
 
     <Fact>
@@ -131,9 +127,7 @@ Public Class GigeCamSingleTests
         Assert.True(Enabled("TBStrobe"))
 
         Assert.Empty(Type("TBStrobe", 250, "BTStrobe"))
-        Dim Strobe As Integer()() = {New Integer(0) {}, New Integer(0) {}, New Integer(0) {}}
-        Read(Function() CType(Member("FTIRCamera"), IRCLR.FTIRClrInterface).FT_GetStrobe(Strobe(0), Strobe(1), Strobe(2)))
-        Assert.Equal({250, 250}, {Strobe(1)(0), Strobe(2)(0)})
+        Assert.Equal({0, 250, 250}, Strobe("FTIRCamera"))
 
         Assert.Equal("参数范围错误!<0 - 1000>", Type("TBStrobe", 1001, "BTStrobe")(0))
         Assert.Equal("250", Text("TBStrobe"))
@@ -188,7 +182,7 @@ Public Class GigeCamSingleTests
         Assert.Empty(Click("BTOpenCamera"))
         Run(Sub() Array.ForEach(Names, Sub(Name) CType(Member(Name), TextBox).Text = ""))
         Assert.Empty(Click("BT"))
-        Assert.Equal({"1", "10000", "1", "640", "480"}, Boxes(Names))
+        Assert.Equal({"1", "10000", "1", "640", "480"}, Texts(Names))
     End Sub
 
     <Fact>
