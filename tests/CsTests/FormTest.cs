@@ -81,14 +81,19 @@ public abstract class FormTest : IDisposable
     /// <summary>Clicks a button, check box or menu item as the mouse would.</summary>
     protected List<string> Click(string control)
     {
-        return Run(() =>
+        return Run(() => Press(control));
+    }
+
+    void Press(string control)
+    {
+        object c = Member(control);
+        if (c is ToolStripItem)
+            ((ToolStripItem)c).PerformClick();
+        else
         {
-            object c = Member(control);
-            if (c is ToolStripItem)
-                ((ToolStripItem)c).PerformClick();
-            else
-                c.GetType().GetMethod("OnClick", Any, null, new[] { typeof(EventArgs) }, null).Invoke(c, new object[] { EventArgs.Empty });
-        });
+            Assert.True(((Control)c).Enabled, control + " is disabled");
+            c.GetType().GetMethod("OnClick", Any, null, new[] { typeof(EventArgs) }, null).Invoke(c, new object[] { EventArgs.Empty });
+        }
     }
 
     protected List<string> Type(string textBox, object value, string button)
@@ -118,15 +123,47 @@ public abstract class FormTest : IDisposable
         return Read(() => ((Control)Member(control)).Text);
     }
 
+    protected string[] Texts(params string[] controls)
+    {
+        return Array.ConvertAll(controls, Text);
+    }
+
     protected bool Enabled(string control)
     {
         return Read(() => ((Control)Member(control)).Enabled);
     }
 
-    /// <summary>Waits for the next frame that DrawUtil writes for the control's window.</summary>
-    protected Frame NextFrame(string control)
+    /// <summary>Shutter, gain and digital shift of the camera behind a form field.</summary>
+    protected int[] Settings(string camera)
+    {
+        int[][] values = { new int[1], new int[1], new int[1] };
+        IRCLR.FTIRClrInterface c = (IRCLR.FTIRClrInterface)Member(camera);
+        Read(() => c.FT_GetShutter(values[0]) | c.FT_GetGain(values[1]) | c.FT_GetDigitalShift(values[2]));
+        return Array.ConvertAll(values, v => v[0]);
+    }
+
+    /// <summary>Present flag, delay and duration of the strobe of the camera behind a form field.</summary>
+    protected int[] Strobe(string camera)
+    {
+        int[][] values = { new int[1], new int[1], new int[1] };
+        Read(() => ((IRCLR.FTIRClrInterface)Member(camera)).FT_GetStrobe(values[0], values[1], values[2]));
+        return Array.ConvertAll(values, v => v[0]);
+    }
+
+    /// <summary>
+    /// Waits for the next frame that DrawUtil writes for the control's window, after a click on
+    /// button when one is given. The old frame goes in the same step on the form's thread as the
+    /// click, so no frame drawn before the click counts.
+    /// </summary>
+    protected Frame NextFrame(string control, string button = null)
     {
         string[] files = FrameFiles(control);
+        Assert.Empty(Run(() =>
+        {
+            Array.ForEach(files, File.Delete);
+            if (button != null)
+                Press(button);
+        }));
         Wait(() => File.Exists(files[0]) || File.Exists(files[1]));
         return new Frame(File.ReadAllBytes(File.Exists(files[0]) ? files[0] : files[1]));
     }
@@ -135,6 +172,7 @@ public abstract class FormTest : IDisposable
     protected bool NoFrame(string control)
     {
         string[] files = FrameFiles(control);
+        Run(() => Array.ForEach(files, File.Delete));
         Thread.Sleep(500);
         return !File.Exists(files[0]) && !File.Exists(files[1]);
     }
@@ -142,9 +180,7 @@ public abstract class FormTest : IDisposable
     string[] FrameFiles(string control)
     {
         long handle = Read(() => ((Control)Member(control)).Handle.ToInt64());
-        string[] files = { Path.Combine(Frames, handle + ".pgm"), Path.Combine(Frames, handle + ".ppm") };
-        Array.ForEach(files, File.Delete);
-        return files;
+        return new[] { Path.Combine(Frames, handle + ".pgm"), Path.Combine(Frames, handle + ".ppm") };
     }
 
     protected static void Wait(Func<bool> condition)

@@ -156,6 +156,7 @@ namespace TalriFen
             this.menuStopRefresh.Name = "menuStopRefresh";
             this.menuStopRefresh.Size = new System.Drawing.Size(124, 22);
             this.menuStopRefresh.Text = "停止刷新";
+            this.menuStopRefresh.Click += new System.EventHandler(this.menuStopRefresh_Click);
             // 
             // OpenCameraTwo
             // 

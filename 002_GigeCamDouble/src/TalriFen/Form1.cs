@@ -61,6 +61,12 @@ namespace TalriFen
             m_CameraTwo.FT_RefreshCameraList(true);
         }
 
+        private void menuStopRefresh_Click(object sender, EventArgs e)
+        {
+            m_CameraOne.FT_RefreshCameraList(false);
+            m_CameraTwo.FT_RefreshCameraList(false);
+        }
+
         /// <summary>
         /// Returns an HGLOBAL that the caller owns and must release with FreeHGlobal. Exactly
         /// SizeOf(MyObject) bytes are copied from szByte, so the array must be at least that long.
@@ -436,15 +442,17 @@ namespace TalriFen
         private void rdSoftWare_CheckedChanged(object sender, EventArgs e)
         {
             bool bEnable = cbSoftWare.Checked;
+            // Checking this box first clears the hardware box, which raises
+            // checkBox1_CheckedChanged for camera one when it was checked; the trigger is set after
+            // it.
+            if (bEnable)
+                cBHardWareOne.Checked = false;
             // Setting Checked to false here raises this handler again, which calls
             // SetTriggerFunction with the trigger disabled.
             if (!SetTriggerFunction(m_CameraOne, bEnable, 0))
                 cbSoftWare.Checked = false;
             bSoftWare.Enabled = bEnable;
             btnContinueSoft1.Enabled = bEnable;
-            // When the hardware box was checked, clearing it raises checkBox1_CheckedChanged for
-            // camera one.
-            cBHardWareOne.Checked = false;
             btnContinueSoft1.Text = "连续软件触发";
             timerContinueSoft1.Enabled = false;
             bContinueSoft1 = false;
@@ -482,6 +490,11 @@ namespace TalriFen
         private void checkBox1_CheckedChanged(object sender, EventArgs e)
         {
             bool bCheck = cBHardWareOne.Checked;
+            // Checking this box first clears the software box, which raises
+            // rdSoftWare_CheckedChanged; that resets the continuous-trigger button and stops its
+            // timer. The trigger is set after it.
+            if (bCheck)
+                cbSoftWare.Checked = false;
 
             if (!SetTriggerFunction(m_CameraOne, bCheck, (int)FTIRClrInterface.FC_TRIGGER_SOURCE.TRIGGER_SOURCE_ONE))
             {
@@ -491,9 +504,6 @@ namespace TalriFen
 
             else
             {
-                // Clearing the software box raises rdSoftWare_CheckedChanged, which resets the
-                // continuous-trigger button and stops its timer.
-                cbSoftWare.Checked = false;
                 bSoftWare.Enabled = false;
                 btnContinueSoft1.Enabled = false;
             }
@@ -681,11 +691,13 @@ namespace TalriFen
         private void cBSoftWareTwo_CheckedChanged(object sender, EventArgs e)
         {
             bool bEnable = cBSoftWareTwo.Checked;
+            // Checking this box first clears the hardware box, which raises
+            // cBHardWareTwo_CheckedChanged when it was checked; the trigger is set after it.
+            if (bEnable)
+                cBHardWareTwo.Checked = false;
             if (!SetTriggerFunction(m_CameraTwo, bEnable, 0))
                 cBSoftWareTwo.Checked = false;
             bSoftWareTwo.Enabled = bEnable;
-            // Clearing the hardware box raises cBHardWareTwo_CheckedChanged when it was checked.
-            cBHardWareTwo.Checked = false;
             bContinueSoft2 = false;
             btnContinueSoft2.Enabled = bEnable;
             btnContinueSoft2.Text = "连续软件触发";
@@ -777,6 +789,11 @@ namespace TalriFen
         private void cBHardWareTwo_CheckedChanged(object sender, EventArgs e)
         {
             bool bCheck = cBHardWareTwo.Checked;
+            // Checking this box first clears the software box, which raises
+            // cBSoftWareTwo_CheckedChanged and stops continuous triggering for camera two; the
+            // trigger is set after it.
+            if (bCheck)
+                cBSoftWareTwo.Checked = false;
 
             if (!SetTriggerFunction(m_CameraTwo, bCheck, (int)FTIRClrInterface.FC_TRIGGER_SOURCE.TRIGGER_SOURCE_ONE))
             {
@@ -784,9 +801,6 @@ namespace TalriFen
             }
             else
             {
-                // Clearing the software box raises cBSoftWareTwo_CheckedChanged, which stops
-                // continuous triggering for camera two.
-                cBSoftWareTwo.Checked = false;
                 bSoftWareTwo.Enabled = false;
             }
         }

@@ -242,8 +242,8 @@ namespace CameraDemo
 
       private void FormClosedEventHandler(object sender, FormClosedEventArgs e)
       {
-         // 关闭时停止采集并关闭相机
-         if (bCapture)
+         // 关闭时停止采集并关闭相机; a camera stopped by button3 is still open and is closed too.
+         if (bOpenCamera)
          {
             FTIRCamera.FT_StopCapture();  
             FTIRCamera.FT_CloseCamera();
