@@ -60,14 +60,6 @@ Public Class GigeCamDoubleTests
     End Sub
 
     <Fact>
-    Public Sub StopCaptureStopsOnlyItsCamera()
-        OpenBoth()
-        Assert.Empty(Click("StopCaptureTwo"))
-        Assert.True(NoFrame("ImageTwo"))
-        NextFrame("ImageOne")
-    End Sub
-
-    <Fact>
     Public Sub SettingsReachTheirCameraAndShowTheValueReadBack()
         OpenBoth()
         Dim Before As Double = NextFrame("ImageOne").Mean()

@@ -234,27 +234,23 @@ Public Class Form1
     ''' 关闭时停止采集并关闭相机; a camera that 停止采集 stopped is still open and is closed too.
     ''' </summary>
     Private Sub Form1_FormClosed(ByVal sender As System.Object, ByVal e As FormClosedEventArgs)
-        If bOneOpen Then
-            CameraOne.FT_StopCapture()
-            CameraOne.FT_CloseCamera()
-            bOneCapture = False
-            bOneOpen = False
-            CameraOne.FT_RefreshCameraList(False)
-            TimerCamOne.Enabled = False
-        End If
-        DrawUtil.FD_ReleaseDraw(hOneDraw)
-        hOneDraw = IntPtr.Zero
+        CloseCamera(CameraOne, bOneOpen, bOneCapture, TimerCamOne, hOneDraw)
+        CloseCamera(CameraTwo, bTwoOpen, bTwoCapture, TimerCamTwo, hTwoDraw)
+    End Sub
 
-        If bTwoOpen Then
-            CameraTwo.FT_StopCapture()
-            CameraTwo.FT_CloseCamera()
-            bTwoCapture = False
-            bTwoOpen = False
-            CameraTwo.FT_RefreshCameraList(False)
-            TimerCamTwo.Enabled = False
+    '函数说明：停止采集并关闭相机, 释放绘制句柄
+    Private Sub CloseCamera(ByVal Camera As IRCLR.FTIRClrInterface, ByRef bOpen As Boolean, ByRef bCapture As Boolean, _
+                            ByVal TimerCam As Timer, ByRef hDraw As IntPtr)
+        If bOpen Then
+            Camera.FT_StopCapture()
+            Camera.FT_CloseCamera()
+            bCapture = False
+            bOpen = False
+            Camera.FT_RefreshCameraList(False)
+            TimerCam.Enabled = False
         End If
-        DrawUtil.FD_ReleaseDraw(hTwoDraw)
-        hTwoDraw = IntPtr.Zero
+        DrawUtil.FD_ReleaseDraw(hDraw)
+        hDraw = IntPtr.Zero
     End Sub
 
     Private Sub TimerCamOne_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)

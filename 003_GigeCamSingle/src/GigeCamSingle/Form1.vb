@@ -63,11 +63,6 @@ Public Class Form1
             FTIRCamera.FT_RefreshCameraList(False)
         End If
 
-        If bDraw Then
-            DrawUtil.FD_ReleaseDraw(hDraw)
-            hDraw = IntPtr.Zero
-            bDraw = False
-        End If
         TimerCam.Enabled = False
         TimerRate.Enabled = False
     End Sub
@@ -477,10 +472,6 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Runs every 1000 ms, so the shown value is the count gathered since the previous tick, after
-    ''' which it is cleared.
-    ''' </summary>
-    ''' <summary>
     ''' The draw surface is created and released for every frame, so a Bayer toggle, which changes
     ''' the bit depth, takes effect on the next frame.
     ''' </summary>
@@ -505,6 +496,10 @@ Public Class Form1
         nRate += 1
     End Sub
 
+    ''' <summary>
+    ''' Runs every 1000 ms, so the shown value is the count gathered since the previous tick, after
+    ''' which it is cleared.
+    ''' </summary>
     Private Sub TimerRate_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerRate.Tick
         TextRate.Text = nRate.ToString()
         nRate = 0
