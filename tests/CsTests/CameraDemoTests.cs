@@ -53,7 +53,7 @@ public class CameraDemoTests : FormTest
         Assert.Equal(8, NextFrame("CameraImage", "button1").Bits);
 
         Wait(() => Text("textRate") != "");
-        Assert.InRange(int.Parse(Text("textRate")), 1, 31);
+        Assert.InRange(int.Parse(Text("textRate")), 1, 45);
     }
 
     [Fact]

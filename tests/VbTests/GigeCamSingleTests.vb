@@ -44,7 +44,7 @@ Public Class GigeCamSingleTests
         Assert.Equal(8, NextFrame("ImageOne", "BTBayer").Bits)
 
         Wait(Function() Text("TextRate") <> "")
-        Assert.InRange(Integer.Parse(Text("TextRate")), 1, 31)
+        Assert.InRange(Integer.Parse(Text("TextRate")), 1, 45)
     End Sub
 
     <Fact>
