@@ -198,12 +198,15 @@ internal partial class Module1 {
 
     internal static unsafe uint cip(FC_VISION.CDeviceManager* self, void* pInBuffer, uint ulInSize, void* pOutBuffer, uint ulOutSize, uint dwIoControlCode, uint* pReturnSize) {
         uint status = 0u;
-        // DeviceIoControl returns a nonzero BOOL on success. A result of 1 is mapped to 0, and any
-        // other value is passed back unchanged.
+        // DeviceIoControl returns a nonzero BOOL on success. A result of 1 is mapped to 0, a
+        // failure (0) to the error code from GetLastError, and any other value is passed back
+        // unchanged.
         status = (uint)DeviceIoControl(*(int*)((nint)self + 100), dwIoControlCode, pInBuffer, ulInSize, pOutBuffer, ulOutSize, pReturnSize, 0);
         int code;
         if (status == 1u) {
             code = 0;
+        } else if (status == 0u) {
+            code = (int)GetLastError();
         } else {
             code = (int)status;
         }

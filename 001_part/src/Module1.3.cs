@@ -897,13 +897,13 @@ internal partial class Module1
             return null;
         }
         _LIST_ENTRY* entry = null;
+        cri(list);
         if (0 != *(int*)((byte*)list + 32))
         {
-            cri(list);
             entry = RemoveTailList((_LIST_ENTRY*)list);
             *(int*)((byte*)list + 32) = *(int*)((byte*)list + 32) - 1;
-            crj(list);
         }
+        crj(list);
         return entry;
     }
 

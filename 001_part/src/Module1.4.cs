@@ -787,15 +787,17 @@ internal unsafe partial class Module1
         // realloc resizes an existing data block, or allocates one when the pointer is 0.
         for (int i = 0; i < 8; i++)
         {
-            *(int*)((nint)self + 148 + i * 16 + 12) = (int)realloc((void*)(*(int*)((nint)self + 148 + i * 16 + 12)), ulSize);
+            void* data = realloc((void*)(*(int*)((nint)self + 148 + i * 16 + 12)), ulSize);
 
-            // On an allocation failure the pools are freed and the function returns without
-            // resuming the thread.
-            if (0 == *(int*)((nint)self + 148 + i * 16 + 12))
+            // On an allocation failure the old block stays in its entry, the pools are freed and
+            // the function returns without resuming the thread.
+            if (0 == (nint)data)
             {
                 cvf(self);
                 return 3221282832;
             }
+
+            *(int*)((nint)self + 148 + i * 16 + 12) = (int)data;
 
             *(int*)((nint)self + 148 + i * 16 + 8) = 0;
             crk((FC_VISION._FC_LIST*)((nint)self + 12), (_LIST_ENTRY*)((nint)self + 148 + i * 16));
