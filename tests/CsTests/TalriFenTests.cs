@@ -89,6 +89,7 @@ public class TalriFenTests : FormTest
 
         OpenBoth();
         Assert.Empty(Type("tBShutter", 0, "button3"));
+        Assert.Empty(Type("tBShutter", "", "button3"));
         Assert.Equal(new[] { "参数范围错误！" }, Type("tBGain", 9, "button4"));
         Assert.Equal(new[] { "参数范围错误！" }, Type("tBDigital", 5, "button5"));
         Assert.Empty(Type("tShutterTwo", 10001, "bShutterTwo"));
@@ -124,6 +125,9 @@ public class TalriFenTests : FormTest
     [Fact]
     public void SoftwareTriggerGivesOneFrameAPressOnItsCamera()
     {
+        // Refused before opening: the box clears and its buttons stay off.
+        Click("cbSoftWare");
+        Assert.False(Read(() => ((CheckBox)Member("cbSoftWare")).Checked) || Enabled("bSoftWare") || Enabled("btnContinueSoft1"));
         OpenBoth();
         Assert.Empty(Click("cbSoftWare"));
         Assert.Empty(Click("cBSoftWareTwo"));

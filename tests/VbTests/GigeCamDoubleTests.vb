@@ -29,13 +29,16 @@ Public Class GigeCamDoubleTests
         Assert.Equal({"1000", "100", "2", "10"}, Texts("TextShutterOne", "TextGainOne", "TextDigitalOne", "TextStrobeOne"))
         Assert.Equal({"1000", "100", "2", "10"}, Texts("TextShutterTwo", "TextGainTwo", "TextDigitalTwo", "TextStrobeTwo"))
 
+        ' A reopen would refill the boxes from the cameras.
+        Run(Sub() CType(Member("TextShutterOne"), TextBox).Text = "5")
+        Run(Sub() CType(Member("TextShutterTwo"), TextBox).Text = "6")
+        OpenBoth()
+        Assert.Equal({"5", "6"}, Texts("TextShutterOne", "TextShutterTwo"))
+
         Assert.Empty(Click("StopCaptureOne"))
         Assert.Empty(Click("StopCaptureTwo"))
         Assert.True(NoFrame("ImageOne"))
         Assert.True(NoFrame("ImageTwo"))
-        ' A reopen would refill the boxes from the cameras.
-        Run(Sub() CType(Member("TextShutterOne"), TextBox).Text = "5")
-        Run(Sub() CType(Member("TextShutterTwo"), TextBox).Text = "6")
         NextFrame("ImageOne", "StartCaptureOne")
         NextFrame("ImageTwo", "StartCaptureTwo")
         Assert.Equal({"5", "6"}, Texts("TextShutterOne", "TextShutterTwo"))
@@ -90,6 +93,7 @@ Public Class GigeCamDoubleTests
         For I As Integer = 0 To Buttons.Length - 1
             Assert.Equal({"参数范围不对"}, Type(Boxes(I), Values(I), Buttons(I)))
         Next
+        Assert.Equal({"参数范围不对"}, Type("TextShutterOne", "", "ShutterOne"))
         Dim Shutter As Integer() = {0}
         Read(Function() CType(Member("CameraOne"), IRCLR.FTIRClrInterface).FT_GetShutter(Shutter))
         Assert.Equal(1000, Shutter(0))
@@ -105,13 +109,13 @@ Public Class GigeCamDoubleTests
 
         Assert.Empty(Type("TextStrobeOne", 300, "StrobeOne"))
         Assert.Empty(Type("TextStrobeTwo", 400, "StrobeTwo"))
-        Assert.Equal({0, 300, 300}, Strobe("CameraOne"))
-        Assert.Equal({0, 400, 400}, Strobe("CameraTwo"))
+        Assert.Equal({1, 300, 300}, Strobe("CameraOne"))
+        Assert.Equal({1, 400, 400}, Strobe("CameraTwo"))
         Assert.Equal({"300", "400"}, Texts("TextStrobeOne", "TextStrobeTwo"))
 
         Assert.Equal({"参数范围错误"}, Type("TextStrobeOne", 1001, "StrobeOne"))
         Assert.Equal({"参数范围错误"}, Type("TextStrobeTwo", -1, "StrobeTwo"))
-        Assert.Equal({0, 300, 300}, Strobe("CameraOne"))
+        Assert.Equal({1, 300, 300}, Strobe("CameraOne"))
     End Sub
 
     <Fact>

@@ -336,12 +336,16 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' This handler does two jobs. An open but stopped camera only restarts transfer. Otherwise it
-    ''' opens the camera, loads the hardware info, image size and Bayer pattern, sets up the
+    ''' This handler does two jobs. A capturing camera is left as it is, and an open but stopped camera
+    ''' only restarts transfer. Otherwise it opens the camera, loads the hardware info, image size and Bayer pattern, sets up the
     ''' controls, starts the display timer and starts transfer.
     ''' </summary>
     Private Sub StartCaptureOne_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StartCaptureOne.Click
 
+
+        If bOneCapture = True Then
+            Exit Sub
+        End If
 
         If bOneOpen = True And bOneCapture = False Then
 
@@ -378,6 +382,7 @@ Public Class Form1
 
         Dim IntPtrData As IntPtr
         IntPtrData = System.Runtime.InteropServices.Marshal.AllocHGlobal(Len)
+        System.Runtime.InteropServices.Marshal.FreeHGlobal(IntPtrData)
         'create IntPrt
         IntPtrData = ObjectToPtr(OnefcHardWare, szData)
         ' The ranges the set handlers check come from this structure: Feature0 for shutter,
@@ -429,6 +434,8 @@ Public Class Form1
 
         '摄像头开始传输
         If CameraOne.FT_StartCapture(2) <> 0 Then
+            TimerCamOne.Enabled = False
+            CameraOne.FT_CloseCamera()
             bOneOpen = False
             MessageBox.Show("启动传输失败！")
             Return
@@ -498,11 +505,8 @@ Public Class Form1
 
         Dim Value As Integer = 0
         Dim Feature As IGFCAM.FC_PARAMTER = IGFCAM.FC_PARAMTER.Shutter
-        ' Integer.Parse throws on empty or non-numeric text, so the range check only ever sees
-        ' numbers.
-        Value = Integer.Parse(TextShutterOne.Text)
-
-        If Value < OnefcHardWare.Feature0.ulMinValue Or Value > OnefcHardWare.Feature0.ulMaxValue Then
+        ' Text that is no number gets the same message as a value out of range.
+        If Not Integer.TryParse(TextShutterOne.Text, Value) OrElse Value < OnefcHardWare.Feature0.ulMinValue Or Value > OnefcHardWare.Feature0.ulMaxValue Then
             MessageBox.Show("参数范围不对")
             Return
         End If
@@ -521,10 +525,7 @@ Public Class Form1
 
         Dim Value As Integer = 0
         Dim Feature As IGFCAM.FC_PARAMTER = IGFCAM.FC_PARAMTER.Gain
-        Value = Integer.Parse(TextGainOne.Text)
-
-
-        If Value < OnefcHardWare.Feature1.ulMinValue Or Value > OnefcHardWare.Feature1.ulMaxValue Then
+        If Not Integer.TryParse(TextGainOne.Text, Value) OrElse Value < OnefcHardWare.Feature1.ulMinValue Or Value > OnefcHardWare.Feature1.ulMaxValue Then
             MessageBox.Show("参数范围不对")
             Return
         End If
@@ -541,10 +542,7 @@ Public Class Form1
 
         Dim Value As Integer = 0
         Dim Feature As IGFCAM.FC_PARAMTER = IGFCAM.FC_PARAMTER.DigitalShift
-        Value = Integer.Parse(TextDigitalOne.Text)
-
-
-        If Value < OnefcHardWare.Feature3.ulMinValue Or Value > OnefcHardWare.Feature3.ulMaxValue Then
+        If Not Integer.TryParse(TextDigitalOne.Text, Value) OrElse Value < OnefcHardWare.Feature3.ulMinValue Or Value > OnefcHardWare.Feature3.ulMaxValue Then
             MessageBox.Show("参数范围不对")
             Return
         End If
@@ -565,10 +563,7 @@ Public Class Form1
     Private Sub StrobeOne_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StrobeOne.Click
         Dim strTime As Integer = 0
 
-        strTime = Integer.Parse(TextStrobeOne.Text)
-
-
-        If strTime < OnefcHardWare.Strobe.DelayInfo.ulMinValue Or strTime > OnefcHardWare.Strobe.DelayInfo.ulMaxValue Then
+        If Not Integer.TryParse(TextStrobeOne.Text, strTime) OrElse strTime < OnefcHardWare.Strobe.DelayInfo.ulMinValue Or strTime > OnefcHardWare.Strobe.DelayInfo.ulMaxValue Then
             MessageBox.Show("参数范围错误")
             Return
         End If
@@ -577,7 +572,7 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Keeps the enable value as read and sets both delay and duration to i. It returns the delay
+    ''' Sets the enable value from bPresent and both delay and duration to i. It returns the delay
     ''' read back, so even after a failed set the text box shows the camera's current value.
     ''' </summary>
     Private Function SetStrobeFunction(ByVal Camera As IRCLR.FTIRClrInterface, ByVal bPresent As Boolean, ByVal i As Integer) As Integer
@@ -586,6 +581,7 @@ Public Class Form1
         Dim lastime As Integer() = New Integer() {1}
         Camera.FT_GetStrobe(enable, delayTime, lastime)
 
+        enable(0) = If(bPresent, 1, 0)
         delayTime(0) = i
         lastime(0) = i
 
@@ -649,6 +645,10 @@ Public Class Form1
     ''' </summary>
     Private Sub StartCaptureTwo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StartCaptureTwo.Click
 
+        If bTwoCapture = True Then
+            Exit Sub
+        End If
+
         If bTwoOpen = True And bTwoCapture = False Then
 
             If 0 <> CameraTwo.FT_StartCapture(2) Then
@@ -680,6 +680,7 @@ Public Class Form1
 
         Dim IntPtrData As IntPtr
         IntPtrData = System.Runtime.InteropServices.Marshal.AllocHGlobal(Len)
+        System.Runtime.InteropServices.Marshal.FreeHGlobal(IntPtrData)
         IntPtrData = ObjectToPtr(TwofcHardWare, szData)
         TwofcHardWare = DirectCast(Runtime.[InteropServices].Marshal.PtrToStructure(IntPtrData, GetType(IGFCAM.FC_HARDWARE)), IGFCAM.FC_HARDWARE)
         System.Runtime.InteropServices.Marshal.FreeHGlobal(IntPtrData)
@@ -723,6 +724,8 @@ Public Class Form1
 
         '摄像头开始传输
         If CameraTwo.FT_StartCapture(2) <> 0 Then
+            TimerCamTwo.Enabled = False
+            CameraTwo.FT_CloseCamera()
             bTwoOpen = False
             MessageBox.Show("启动传输失败！")
             Return
@@ -746,9 +749,7 @@ Public Class Form1
 
         Dim Value As Integer = 0
         Dim Feature As IGFCAM.FC_PARAMTER = IGFCAM.FC_PARAMTER.Shutter
-        Value = Integer.Parse(TextShutterTwo.Text)
-
-        If Value < TwofcHardWare.Feature0.ulMinValue Or Value > TwofcHardWare.Feature0.ulMaxValue Then
+        If Not Integer.TryParse(TextShutterTwo.Text, Value) OrElse Value < TwofcHardWare.Feature0.ulMinValue Or Value > TwofcHardWare.Feature0.ulMaxValue Then
             MessageBox.Show("参数范围不对")
             Return
         End If
@@ -765,9 +766,7 @@ Public Class Form1
         End If
         Dim Value As Integer = 0
         Dim Feature As IGFCAM.FC_PARAMTER = IGFCAM.FC_PARAMTER.Gain
-        Value = Integer.Parse(TextGainTwo.Text)
-
-        If Value < TwofcHardWare.Feature1.ulMinValue Or Value > TwofcHardWare.Feature1.ulMaxValue Then
+        If Not Integer.TryParse(TextGainTwo.Text, Value) OrElse Value < TwofcHardWare.Feature1.ulMinValue Or Value > TwofcHardWare.Feature1.ulMaxValue Then
             MessageBox.Show("参数范围不对")
             Return
         End If
@@ -784,10 +783,7 @@ Public Class Form1
 
         Dim Value As Integer = 0
         Dim Feature As IGFCAM.FC_PARAMTER = IGFCAM.FC_PARAMTER.DigitalShift
-        Value = Integer.Parse(TextDigitalTwo.Text)
-
-
-        If Value < TwofcHardWare.Feature3.ulMinValue Or Value > TwofcHardWare.Feature3.ulMaxValue Then
+        If Not Integer.TryParse(TextDigitalTwo.Text, Value) OrElse Value < TwofcHardWare.Feature3.ulMinValue Or Value > TwofcHardWare.Feature3.ulMaxValue Then
             MessageBox.Show("参数范围不对")
             Return
         End If
@@ -806,9 +802,7 @@ Public Class Form1
     Private Sub StrobeTwo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StrobeTwo.Click
         Dim strTime As Integer = 0
 
-        strTime = Integer.Parse(TextStrobeTwo.Text)
-
-        If strTime < TwofcHardWare.Strobe.DelayInfo.ulMinValue Or strTime > TwofcHardWare.Strobe.DelayInfo.ulMaxValue Then
+        If Not Integer.TryParse(TextStrobeTwo.Text, strTime) OrElse strTime < TwofcHardWare.Strobe.DelayInfo.ulMinValue Or strTime > TwofcHardWare.Strobe.DelayInfo.ulMaxValue Then
             MessageBox.Show("参数范围错误")
             Return
         End If

@@ -155,8 +155,10 @@ namespace TalriFen
                     if (m_CameraOne.FT_StartCapture((int)FTIRClrInterface.FC_CAPTURE.FC_CAPTUREMODE_PLAY) != 0)
                     {
 
-                        // Clearing bOpenOne sends the next click down the full open path again
-                        // instead of the restart-only path.
+                        // The camera is closed and polling stops. Clearing bOpenOne sends the next
+                        // click down the full open path again instead of the restart-only path.
+                        timerCamOne.Enabled = false;
+                        m_CameraOne.FT_CloseCamera();
                         bOpenOne = false;
 
                         MessageBox.Show("启动传输失败！");
@@ -229,7 +231,8 @@ namespace TalriFen
 
                     if (m_CameraTwo.FT_StartCapture((int)FTIRClrInterface.FC_CAPTURE.FC_CAPTUREMODE_PLAY) != 0)
                     {
-
+                        timerCamTwo.Enabled = false;
+                        m_CameraTwo.FT_CloseCamera();
                         bOpenTwo = false;
 
                         MessageBox.Show("启动传输失败！");
@@ -448,9 +451,12 @@ namespace TalriFen
             if (bEnable)
                 cBHardWareOne.Checked = false;
             // Setting Checked to false here raises this handler again, which calls
-            // SetTriggerFunction with the trigger disabled.
+            // SetTriggerFunction with the trigger disabled; the buttons below follow the cleared box.
             if (!SetTriggerFunction(m_CameraOne, bEnable, 0))
+            {
                 cbSoftWare.Checked = false;
+                bEnable = false;
+            }
             bSoftWare.Enabled = bEnable;
             btnContinueSoft1.Enabled = bEnable;
             btnContinueSoft1.Text = "连续软件触发";
@@ -532,11 +538,9 @@ namespace TalriFen
                 return;
             }
             int nValue = 0;
-            // The text must parse as an int, because int.Parse throws on empty or non-numeric
-            // input. Shutter limits come from Feature[0], and an out-of-range value returns
-            // without a message.
-            nValue = int.Parse(tBShutter.Text);
-            if (nValue < fcHardWareOne.Feature[0].ulMinValue || nValue > fcHardWareOne.Feature[0].ulMaxValue)
+            // Shutter limits come from Feature[0]. Text that is not an int and an out-of-range
+            // value return without a message.
+            if (!int.TryParse(tBShutter.Text, out nValue) || nValue < fcHardWareOne.Feature[0].ulMinValue || nValue > fcHardWareOne.Feature[0].ulMaxValue)
             {
                 return;
             }
@@ -588,8 +592,7 @@ namespace TalriFen
                 return;
             }
             int nValue = 0;
-            nValue = int.Parse(tShutterTwo.Text);
-            if (nValue < fcHardWareTwo.Feature[0].ulMinValue || nValue > fcHardWareTwo.Feature[0].ulMaxValue)
+            if (!int.TryParse(tShutterTwo.Text, out nValue) || nValue < fcHardWareTwo.Feature[0].ulMinValue || nValue > fcHardWareTwo.Feature[0].ulMaxValue)
             {
                 return;
             }
@@ -605,9 +608,8 @@ namespace TalriFen
                 return;
             }
             int nValue = 0;
-            nValue = int.Parse(tBGain.Text);
             // Gain limits come from Feature[1].
-            if (nValue < fcHardWareOne.Feature[1].ulMinValue || nValue > fcHardWareOne.Feature[1].ulMaxValue)
+            if (!int.TryParse(tBGain.Text, out nValue) || nValue < fcHardWareOne.Feature[1].ulMinValue || nValue > fcHardWareOne.Feature[1].ulMaxValue)
             {
                 MessageBox.Show("参数范围错误！");
                 return;
@@ -624,8 +626,7 @@ namespace TalriFen
                 return;
             }
             int nValue = 0;
-            nValue = int.Parse(tGainTwo.Text);
-            if (nValue < fcHardWareTwo.Feature[1].ulMinValue || nValue > fcHardWareTwo.Feature[1].ulMaxValue)
+            if (!int.TryParse(tGainTwo.Text, out nValue) || nValue < fcHardWareTwo.Feature[1].ulMinValue || nValue > fcHardWareTwo.Feature[1].ulMaxValue)
             {
                 MessageBox.Show("参数范围错误！");
                 return;
@@ -659,9 +660,8 @@ namespace TalriFen
                 return;
             }
             int nValue = 0;
-            nValue = int.Parse(tBDigital.Text);
             // Digital shift limits come from Feature[3].
-            if (nValue < fcHardWareOne.Feature[3].ulMinValue || nValue > fcHardWareOne.Feature[3].ulMaxValue)
+            if (!int.TryParse(tBDigital.Text, out nValue) || nValue < fcHardWareOne.Feature[3].ulMinValue || nValue > fcHardWareOne.Feature[3].ulMaxValue)
             {
                 MessageBox.Show("参数范围错误！");
                 return;
@@ -678,8 +678,7 @@ namespace TalriFen
                 return;
             }
             int nValue = 0;
-            nValue = int.Parse(tDigitalTwo.Text);
-            if (nValue < fcHardWareTwo.Feature[3].ulMinValue || nValue > fcHardWareTwo.Feature[3].ulMaxValue)
+            if (!int.TryParse(tDigitalTwo.Text, out nValue) || nValue < fcHardWareTwo.Feature[3].ulMinValue || nValue > fcHardWareTwo.Feature[3].ulMaxValue)
             {
                 MessageBox.Show("参数范围错误！");
                 return;
@@ -696,7 +695,10 @@ namespace TalriFen
             if (bEnable)
                 cBHardWareTwo.Checked = false;
             if (!SetTriggerFunction(m_CameraTwo, bEnable, 0))
+            {
                 cBSoftWareTwo.Checked = false;
+                bEnable = false;
+            }
             bSoftWareTwo.Enabled = bEnable;
             bContinueSoft2 = false;
             btnContinueSoft2.Enabled = bEnable;
@@ -735,10 +737,9 @@ namespace TalriFen
                 return;
             }
             int i = 0;
-            i = Int32.Parse(tBStrobeOne.Text);
             // The range is checked only against the delay limits, even though the same value is
             // also written as the duration.
-            if (i < fcHardWareOne.Strobe.DelayInfo.ulMinValue || i > fcHardWareOne.Strobe.DelayInfo.ulMaxValue)
+            if (!Int32.TryParse(tBStrobeOne.Text, out i) || i < fcHardWareOne.Strobe.DelayInfo.ulMinValue || i > fcHardWareOne.Strobe.DelayInfo.ulMaxValue)
             {
                 MessageBox.Show("参数范围错误！");
                 return;
@@ -776,8 +777,7 @@ namespace TalriFen
                 return;
             }
             int i = 0;
-            i = Int32.Parse(tStrobeTwo.Text);
-            if (i < fcHardWareTwo.Strobe.DelayInfo.ulMinValue || i > fcHardWareTwo.Strobe.DelayInfo.ulMaxValue)
+            if (!Int32.TryParse(tStrobeTwo.Text, out i) || i < fcHardWareTwo.Strobe.DelayInfo.ulMinValue || i > fcHardWareTwo.Strobe.DelayInfo.ulMaxValue)
             {
                 MessageBox.Show("参数范围错误！");
                 return;
