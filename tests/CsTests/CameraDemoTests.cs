@@ -31,10 +31,13 @@ public class CameraDemoTests : FormTest
         Assert.Equal(new[] { "10000", "1", "1", "640", "480" }, Texts("maxvalue", "minvalue", "stepvalue", "lweith", "lheight"));
         Assert.Equal(640, NextFrame("CameraImage").Width);
 
-        Assert.Empty(Click("button3"));
-        Assert.True(NoFrame("CameraImage"));
         // A reopen would refill the box from the camera.
         Run(() => ((TextBox)Member("fShutter")).Text = "5");
+        Assert.Empty(Click("button2"));
+        Assert.Equal("5", Text("fShutter"));
+
+        Assert.Empty(Click("button3"));
+        Assert.True(NoFrame("CameraImage"));
         Assert.Equal(480, NextFrame("CameraImage", "button2").Height);
         Assert.Equal("5", Text("fShutter"));
     }
@@ -79,6 +82,7 @@ public class CameraDemoTests : FormTest
         Assert.Empty(Type("fShutter", 10001, "SetShutter"));
         Assert.Equal(new[] { "参数范围错误！" }, Type("fGain", 401, "SetGain"));
         Assert.Equal(new[] { "参数范围错误！" }, Type("fDigital", -1, "SetDigital"));
+        Assert.Equal(new[] { "参数范围错误！" }, Type("fGain", "", "SetGain"));
         Assert.Equal(new[] { 1000, 100, 2 }, Settings("FTIRCamera"));
     }
 
@@ -119,9 +123,9 @@ public class CameraDemoTests : FormTest
         Assert.True(Enabled("SetStrobe") && Enabled("fStrobe"));
 
         Assert.Empty(Type("fStrobe", 250, "SetStrobe"));
-        Assert.Equal(new[] { 0, 250, 250 }, Strobe("FTIRCamera"));
+        Assert.Equal(new[] { 1, 250, 250 }, Strobe("FTIRCamera"));
         Assert.Equal(new[] { "参数范围错误！" }, Type("fStrobe", 1001, "SetStrobe"));
-        Assert.Equal(new[] { 0, 250, 250 }, Strobe("FTIRCamera"));
+        Assert.Equal(new[] { 1, 250, 250 }, Strobe("FTIRCamera"));
     }
 
     [Fact]
@@ -164,9 +168,15 @@ public class CameraDemoTests : FormTest
         string[] boxes = { "maxvalue", "minvalue", "stepvalue", "lweith", "lheight" };
         Assert.Equal(new[] { "请打开相机！" }, Click("getvalue"));
         Assert.Empty(Click("button2"));
+        Assert.Empty(Click("MakeTrigger"));
         Run(() => Array.ForEach(boxes, box => ((TextBox)Member(box)).Text = ""));
         Assert.Empty(Click("getvalue"));
         Assert.Equal(new[] { "10000", "1", "1", "640", "480" }, Texts(boxes));
+
+        // The trigger box stays ticked, so its button stays on and the next click turns it off.
+        Assert.True(Enabled("SoftwareTrigger"));
+        Assert.Empty(Click("MakeTrigger"));
+        NextFrame("CameraImage");
     }
 
     [Fact]

@@ -23,10 +23,13 @@ Public Class GigeCamSingleTests
         Assert.Equal({"1", "10000", "1", "640", "480"}, Texts("TBImageMin", "TBImageMax", "TBStepvalue", "TBImageWidth", "TBImageHeight"))
         Assert.Equal(640, NextFrame("ImageOne").Width)
 
-        Assert.Empty(Click("BTCloseCamera"))
-        Assert.True(NoFrame("ImageOne"))
         ' A reopen would refill the box from the camera.
         Run(Sub() CType(Member("TBShutter"), TextBox).Text = "5")
+        Assert.Empty(Click("BTOpenCamera"))
+        Assert.Equal("5", Text("TBShutter"))
+
+        Assert.Empty(Click("BTCloseCamera"))
+        Assert.True(NoFrame("ImageOne"))
         Assert.Equal(480, NextFrame("ImageOne", "BTOpenCamera").Height)
         Assert.Equal("5", Text("TBShutter"))
     End Sub
@@ -75,6 +78,7 @@ Public Class GigeCamSingleTests
         Assert.Equal({"参数范围错误！<1 - 10000>"}, Type("TBShutter", 10001, "BTShutter"))
         Assert.Equal({"参数范围错误!<10 - 400>"}, Type("TBGain", 9, "BTGain"))
         Assert.Equal({"参数范围错误！<0 - 4>"}, Type("TBDigital", 5, "BTDigital"))
+        Assert.Equal({"参数范围错误！<1 - 10000>"}, Type("TBShutter", "", "BTShutter"))
         Assert.Equal({"1000", "100", "2"}, Texts("TBShutter", "TBGain", "TBDigital"))
     End Sub
 
@@ -127,10 +131,10 @@ Public Class GigeCamSingleTests
         Assert.True(Enabled("TBStrobe"))
 
         Assert.Empty(Type("TBStrobe", 250, "BTStrobe"))
-        Assert.Equal({0, 250, 250}, Strobe("FTIRCamera"))
+        Assert.Equal({1, 250, 250}, Strobe("FTIRCamera"))
 
-        Assert.Equal("参数范围错误!<0 - 1000>", Type("TBStrobe", 1001, "BTStrobe")(0))
-        Assert.Equal("250", Text("TBStrobe"))
+        Assert.Equal({"参数范围错误!<0 - 1000>"}, Type("TBStrobe", 1001, "BTStrobe"))
+        Assert.Equal({1, 250, 250}, Strobe("FTIRCamera"))
     End Sub
 
     <Fact>

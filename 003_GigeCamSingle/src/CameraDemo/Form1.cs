@@ -129,8 +129,8 @@ namespace CameraDemo
             FTIRCamera.FT_GetDigitalShift(nPresent);                     //从相机获得数字位移值
             fDigital.Text = nPresent[0].ToString();
             FTIRCamera.FT_GetTrigger(nPresent, nPolarity, nDelay);       //得到外触发参数
-            // Trigger is forced off while keeping the camera's polarity and delay. This matches
-            // bTrigger being cleared in GetImageInfo.
+            // Trigger is forced off while keeping the camera's polarity and delay. GetImageInfo then
+            // takes bTrigger from the trigger box.
             nPresent[0] = 0;
             FTIRCamera.FT_SetTrigger(nPresent[0], nPolarity[0], nDelay[0]);
         }
@@ -152,8 +152,12 @@ namespace CameraDemo
       // 开始图像采集的按钮收到单机事件
         private void button1_Click(object sender, EventArgs e)
         {
-            // A click with the camera open and stopped only restarts streaming; it does not reopen
-            // the camera.
+            // A click while streaming does nothing. A click with the camera open and stopped only
+            // restarts streaming; it does not reopen the camera.
+            if (bCapture)
+            {
+                return;
+            }
             if ((true == bOpenCamera) && (false == bCapture))
             {
                 if (FTIRCamera.FT_StartCapture(2) != 0)
@@ -216,6 +220,8 @@ namespace CameraDemo
             this.timerCam.Enabled = true;
             if (FTIRCamera.FT_StartCapture(2) != 0)
             {
+                this.timerCam.Enabled = false;
+                FTIRCamera.FT_CloseCamera();
                 bOpenCamera = false;
                 MessageBox.Show("启动传输失败");
                 return;
@@ -299,8 +305,9 @@ namespace CameraDemo
 
          FTIRCamera.FT_GetStrobe(nPresent,nPolarity,nDelay);        //得到频闪参数
 
-             // The present flag keeps the camera's value, and the single typed value goes to both
-             // polarity and delay.
+             // The present flag follows bPresent, and the single typed value goes to both polarity
+             // and delay.
+             nPresent[0] = bPresent?1:0;
              nPolarity[0] = i;
              nDelay[0] = i;
 
@@ -362,8 +369,9 @@ namespace CameraDemo
          // 数据分配内存
          pRgb = new byte[CameraWidth * CameraHeight * 3];
          pData = new byte[CameraWidth * CameraHeight];
-         bTrigger = false;
-         bStrobe = false;
+         // The flags follow their boxes, which this call leaves as they are.
+         bTrigger = MakeTrigger.Checked;
+         bStrobe = MakeStrobe.Checked;
          SoftwareTrigger.Enabled = bTrigger;
                 this.btnContinueSoft.Enabled = bTrigger;
          SetStrobe.Enabled = bStrobe;
@@ -381,11 +389,9 @@ namespace CameraDemo
             int nParam = 0;
             FC_PARAMTER Type = FC_PARAMTER.Shutter;
 
-            // Text that is not an integer makes int.Parse throw here. The range check is
-            // inclusive, and out-of-range values return without a message, unlike gain and digital
-            // shift.
-            nParam = int.Parse(fShutter.Text);
-            if ((nParam < fcHardWare.Feature[(int)Type].ulMinValue) || (nParam > fcHardWare.Feature[(int)Type].ulMaxValue))       //参数范围
+            // The range check is inclusive, and text that is not an integer or out-of-range values
+            // return without a message, unlike gain and digital shift.
+            if (!int.TryParse(fShutter.Text, out nParam) || (nParam < fcHardWare.Feature[(int)Type].ulMinValue) || (nParam > fcHardWare.Feature[(int)Type].ulMaxValue))       //参数范围
             {
                 return;
             }
@@ -414,8 +420,7 @@ namespace CameraDemo
          int nParam = 0;
          FC_PARAMTER Type = FC_PARAMTER.Gain;
 
-         nParam = int.Parse(fGain.Text);
-         if ((nParam < fcHardWare.Feature[(int)Type].ulMinValue) || (nParam > fcHardWare.Feature[(int)Type].ulMaxValue))       //参数范围
+         if (!int.TryParse(fGain.Text, out nParam) || (nParam < fcHardWare.Feature[(int)Type].ulMinValue) || (nParam > fcHardWare.Feature[(int)Type].ulMaxValue))       //参数范围
          {
             MessageBox.Show("参数范围错误！");
             return;
@@ -433,8 +438,7 @@ namespace CameraDemo
             int nParam = 0;
             FC_PARAMTER Type = FC_PARAMTER.DigitalShift;
 
-            nParam = int.Parse(fDigital.Text);
-            if ((nParam < fcHardWare.Feature[(int)Type].ulMinValue) || (nParam > fcHardWare.Feature[(int)Type].ulMaxValue))
+            if (!int.TryParse(fDigital.Text, out nParam) || (nParam < fcHardWare.Feature[(int)Type].ulMinValue) || (nParam > fcHardWare.Feature[(int)Type].ulMaxValue))
             {
                 MessageBox.Show("参数范围错误！");
                 return;
@@ -461,9 +465,8 @@ namespace CameraDemo
       private void SetStrobe_Click(object sender, EventArgs e)
       {
          int nParam = 0;
-         nParam = int.Parse(fStrobe.Text);
          // The strobe value is checked against the delay limits reported by the camera.
-         if ((nParam < fcHardWare.Strobe.DelayInfo.ulMinValue) || (nParam > fcHardWare.Strobe.DelayInfo.ulMaxValue))
+         if (!int.TryParse(fStrobe.Text, out nParam) || (nParam < fcHardWare.Strobe.DelayInfo.ulMinValue) || (nParam > fcHardWare.Strobe.DelayInfo.ulMaxValue))
          {
             MessageBox.Show("参数范围错误！");
             return;
@@ -522,17 +525,21 @@ namespace CameraDemo
                 MemStream.Write(bTempPalette, 0, 4);
             }
             byte[] szData = new byte[nDestBitmapSize];
-            // Only Width*Height bytes come from the source. The rest of the padded-size buffer
-            // stays zero.
-            Marshal.Copy(pImageData, szData, 0, Width * Height);
+            // Each source row of Width bytes starts a padded row; the nWidthAlign pad bytes stay
+            // zero.
+            for (int y = 0; y < Height; y++)
+                Marshal.Copy(IntPtr.Add(pImageData, y * Width), szData, y * (Width + nWidthAlign), Width);
             MemStream.Position = nBitmapDataOffset;
             MemStream.Write(szData, 0, nDestBitmapSize);
             MemStream.Flush();
 
             // Reloading from the stream makes GDI+ parse the palette and pixels written above
             // before saving to file.
+            bmp.Dispose();
             bmp = new Bitmap(MemStream);
             bmp.Save(name);
+            bmp.Dispose();
+            MemStream.Dispose();
 
 
         }

@@ -153,8 +153,11 @@ Public Class Form1
     End Sub
 
     Private Sub BTOpenCamera_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTOpenCamera.Click
-        ' Closing only stops capture and leaves bOpenCamera True, so a second press restarts
-        ' transfer instead of opening the camera again.
+        ' A press while capturing does nothing. Closing only stops capture and leaves bOpenCamera
+        ' True, so a second press restarts transfer instead of opening the camera again.
+        If bCapture Then
+            Return
+        End If
         If bOpenCamera And bCapture = False Then
             If 0 <> FTIRCamera.FT_StartCapture(2) Then
                 MessageBox.Show("启动传输失败！")
@@ -183,10 +186,12 @@ Public Class Form1
         ReDim pFc_HardWare(Size)
         FTIRCamera.FT_GetCaptureInfo(pFc_HardWare)
         pFc_HardWarePtr = Marshal.AllocHGlobal(Size)
+        Marshal.FreeHGlobal(pFc_HardWarePtr)
         pFc_HardWarePtr = ObjectToPtr(fcHardWare, pFc_HardWare)
         ' Copies the raw capture info into fcHardWare, whose Feature and Strobe limits the range
         ' checks below rely on.
         fcHardWare = Marshal.PtrToStructure(pFc_HardWarePtr, GetType(IGFCAM.FC_HARDWARE))
+        Marshal.FreeHGlobal(pFc_HardWarePtr)
 
         ' Filter values outside 0 to 4 leave fcBayerPattern at its previous value, which starts as
         ' FC_NOT_BAYER.
@@ -211,6 +216,8 @@ Public Class Form1
         TimerCam.Interval = 14                  '绘图定时器
         TimerCam.Enabled = True
         If 0 <> FTIRCamera.FT_StartCapture(2) Then                        '启动采集异步传输
+            TimerCam.Enabled = False
+            FTIRCamera.FT_CloseCamera()
             bOpenCamera = False
             MessageBox.Show("启动传输失败")
             Return
@@ -298,9 +305,9 @@ Public Class Form1
         Dim pnStrobeDelay As Int32() = {1}
         FTIRCamera.FT_GetStrobe(pnStrobePresent, pnStrobePolarity, pnStrobeDelay)
 
+        pnStrobePresent(0) = If(bPresent, 1, 0)
         pnStrobePolarity(0) = i
         pnStrobeDelay(0) = i
-        ' The present flag is sent back as read from the camera.
         If 0 <> FTIRCamera.FT_SetStrobe(pnStrobePresent(0), pnStrobePolarity(0), pnStrobeDelay(0)) Then
             ' On failure the box is refilled with the polarity the camera reports after the failed
             ' set.
@@ -341,10 +348,8 @@ Public Class Form1
         End If
         Dim nValue As Int32 = 0
         Dim nPara As IGFCAM.FC_PARAMTER = IGFCAM.FC_PARAMTER.Shutter
-        ' Int32.Parse throws FormatException on empty or non-numeric text and OverflowException
-        ' outside the Int32 range.
-        nValue = Int32.Parse(TBShutter.Text)
-        If nValue < fcHardWare.Feature0.ulMinValue Or nValue > fcHardWare.Feature0.ulMaxValue Then
+        ' Text that is no Int32 gets the range message too.
+        If Not Int32.TryParse(TBShutter.Text, nValue) OrElse nValue < fcHardWare.Feature0.ulMinValue Or nValue > fcHardWare.Feature0.ulMaxValue Then
             MessageBox.Show("参数范围错误！<" + fcHardWare.Feature0.ulMinValue.ToString() + " - " + fcHardWare.Feature0.ulMaxValue.ToString() + ">")
         Else
             SetFeatureFunction(nPara, nValue)
@@ -366,8 +371,7 @@ Public Class Form1
 
         Dim nValue As Int32 = 0
         Dim nPara As IGFCAM.FC_PARAMTER = IGFCAM.FC_PARAMTER.Gain
-        nValue = Int32.Parse(TBGain.Text)
-        If nValue < fcHardWare.Feature1.ulMinValue Or nValue > fcHardWare.Feature1.ulMaxValue Then
+        If Not Int32.TryParse(TBGain.Text, nValue) OrElse nValue < fcHardWare.Feature1.ulMinValue Or nValue > fcHardWare.Feature1.ulMaxValue Then
             MessageBox.Show("参数范围错误!<" + fcHardWare.Feature1.ulMinValue.ToString() + " - " + fcHardWare.Feature1.ulMaxValue.ToString() + ">")
         Else
             SetFeatureFunction(nPara, nValue)
@@ -386,8 +390,7 @@ Public Class Form1
 
         Dim nValue As Int32 = 0
         Dim nPara As IGFCAM.FC_PARAMTER = IGFCAM.FC_PARAMTER.DigitalShift
-        nValue = Int32.Parse(TBDigital.Text)
-        If nValue < fcHardWare.Feature3.ulMinValue Or nValue > fcHardWare.Feature3.ulMaxValue Then
+        If Not Int32.TryParse(TBDigital.Text, nValue) OrElse nValue < fcHardWare.Feature3.ulMinValue Or nValue > fcHardWare.Feature3.ulMaxValue Then
             MessageBox.Show("参数范围错误！<" + fcHardWare.Feature3.ulMinValue.ToString() + " - " + fcHardWare.Feature3.ulMaxValue.ToString() + ">")
         Else
             SetFeatureFunction(nPara, nValue)
@@ -423,9 +426,9 @@ Public Class Form1
     Private Sub BTStrobe_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTStrobe.Click
         Dim nPara As Int32 = 0
 
-        nPara = Int32.Parse(TBStrobe.Text)
-        If nPara < fcHardWare.Strobe.DelayInfo.ulMinValue Or nPara > fcHardWare.Strobe.DelayInfo.ulMaxValue Then
+        If Not Int32.TryParse(TBStrobe.Text, nPara) OrElse nPara < fcHardWare.Strobe.DelayInfo.ulMinValue Or nPara > fcHardWare.Strobe.DelayInfo.ulMaxValue Then
             MessageBox.Show("参数范围错误!<" + fcHardWare.Strobe.DelayInfo.ulMinValue.ToString() + " - " + fcHardWare.Strobe.DelayInfo.ulMaxValue.ToString() + ">")
+            Return
         End If
         SetStrobeFunction(bStrobe, nPara)
 

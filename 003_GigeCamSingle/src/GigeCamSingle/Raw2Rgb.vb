@@ -12,11 +12,11 @@ Public Class Raw2Rgb
     ''' Averages one colour over the nLeft, nTop, nWidth, nHeight region of an nImgWidth by
     ''' nImgHeight frame.
     ''' </summary>
-    Public Declare Ansi Function FC_GetBayerRedAvg Lib "Raw2Rgb.dll" (ByRef pData As String, ByVal nLeft As Integer, ByVal nTop As Integer, ByVal nWidth As Integer, ByVal nHeight As Integer, ByVal nImgWidth As Integer, ByVal nImgHeight As Integer, ByVal Pattern As FC_BAYER_PATTERN) As Single
+    Public Declare Ansi Function FC_GetBayerRedAvg Lib "Raw2Rgb.dll" (ByVal pData() As Byte, ByVal nLeft As Integer, ByVal nTop As Integer, ByVal nWidth As Integer, ByVal nHeight As Integer, ByVal nImgWidth As Integer, ByVal nImgHeight As Integer, ByVal Pattern As FC_BAYER_PATTERN) As Single
 
-    Public Declare Ansi Function FC_GetBayerGreenAvg Lib "Raw2Rgb.dll" (ByRef pData As String, ByVal nLeft As Integer, ByVal nTop As Integer, ByVal nWidth As Integer, ByVal nHeight As Integer, ByVal nImgWidth As Integer, ByVal nImgHeight As Integer, ByVal Pattern As FC_BAYER_PATTERN) As Single
+    Public Declare Ansi Function FC_GetBayerGreenAvg Lib "Raw2Rgb.dll" (ByVal pData() As Byte, ByVal nLeft As Integer, ByVal nTop As Integer, ByVal nWidth As Integer, ByVal nHeight As Integer, ByVal nImgWidth As Integer, ByVal nImgHeight As Integer, ByVal Pattern As FC_BAYER_PATTERN) As Single
 
-    Public Declare Ansi Function FC_GetBayerBlueAvg Lib "Raw2Rgb.dll" (ByRef pData As String, ByVal nLeft As Integer, ByVal nTop As Integer, ByVal nWidth As Integer, ByVal nHeight As Integer, ByVal nImgWidth As Integer, ByVal nImgHeight As Integer, ByVal Pattern As FC_BAYER_PATTERN) As Single
+    Public Declare Ansi Function FC_GetBayerBlueAvg Lib "Raw2Rgb.dll" (ByVal pData() As Byte, ByVal nLeft As Integer, ByVal nTop As Integer, ByVal nWidth As Integer, ByVal nHeight As Integer, ByVal nImgWidth As Integer, ByVal nImgHeight As Integer, ByVal Pattern As FC_BAYER_PATTERN) As Single
 
 End Class
 
