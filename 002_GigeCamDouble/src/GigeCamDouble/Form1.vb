@@ -336,9 +336,9 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' This handler does two jobs. A capturing camera is left as it is, and an open but stopped camera
-    ''' only restarts transfer. Otherwise it opens the camera, loads the hardware info, image size and Bayer pattern, sets up the
-    ''' controls, starts the display timer and starts transfer.
+    ''' This handler does two jobs. A capturing camera is left as it is, and an open but stopped
+    ''' camera only restarts transfer. Otherwise it opens the camera, loads the hardware info, image
+    ''' size and Bayer pattern, sets up the controls, starts the display timer and starts transfer.
     ''' </summary>
     Private Sub StartCaptureOne_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StartCaptureOne.Click
 
