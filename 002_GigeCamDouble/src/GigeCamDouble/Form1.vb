@@ -159,39 +159,37 @@ Public Class Form1
     ''' MySize bytes or Marshal.Copy throws.
     ''' </summary>
     Public Function ObjectToPtr(ByRef MyObject As Object, ByRef szByte() As Byte) As IntPtr
-        Dim MyPtr As IntPtr
-        Dim MySize As Integer = Runtime.[InteropServices].Marshal.SizeOf(MyObject)
-        Dim StructOut As IntPtr = Runtime.[InteropServices].Marshal.AllocHGlobal(MySize)
-        Runtime.[InteropServices].Marshal.StructureToPtr(MyObject, StructOut, True)
-        Runtime.[InteropServices].Marshal.Copy(szByte, 0, StructOut, MySize)
-        MyPtr = StructOut
-        Return MyPtr
+        Dim MySize As Integer = System.Runtime.InteropServices.Marshal.SizeOf(MyObject)
+        Dim StructOut As IntPtr = System.Runtime.InteropServices.Marshal.AllocHGlobal(MySize)
+        System.Runtime.InteropServices.Marshal.StructureToPtr(MyObject, StructOut, True)
+        System.Runtime.InteropServices.Marshal.Copy(szByte, 0, StructOut, MySize)
+        Return StructOut
     End Function
 
     '函数说明：软件成像
     Private Sub SetAoi(ByVal Camera As IRCLR.FTIRClrInterface, ByRef nWidth As Integer, ByRef nHeight As Integer)
 
-        Dim iBnX(0) As Integer
-        Dim iBnY(0) As Integer
+        Dim nOffsetX(0) As Integer
+        Dim nOffsetY(0) As Integer
 
-        Dim iEnX(0) As Integer
-        Dim iEnY(0) As Integer
+        Dim nW(0) As Integer
+        Dim nH(0) As Integer
 
-        iBnX(0) = 1
-        iBnY(0) = 1
+        nOffsetX(0) = 1
+        nOffsetY(0) = 1
 
-        iEnX(0) = 1
-        iEnY(0) = 1
+        nW(0) = 1
+        nH(0) = 1
 
         ' Read first so the origin passed to FT_SetImage is the current one. The one-element
         ' arrays act as out parameters.
-        Camera.FT_GetImage(iBnX, iBnY, iEnX, iEnY)
+        Camera.FT_GetImage(nOffsetX, nOffsetY, nW, nH)
 
-        Camera.FT_SetImage(iBnX(0), iBnY(0), nWidth, nHeight)
+        Camera.FT_SetImage(nOffsetX(0), nOffsetY(0), nWidth, nHeight)
 
-        Camera.FT_GetImage(iBnX, iBnY, iEnX, iEnY)
-        nWidth = iEnX(0)
-        nHeight = iEnY(0)
+        Camera.FT_GetImage(nOffsetX, nOffsetY, nW, nH)
+        nWidth = nW(0)
+        nHeight = nH(0)
 
     End Sub
 
@@ -263,33 +261,33 @@ Public Class Form1
 
     '初始化一的一些的参数
     Private Sub InitOneCameraParam()
-        Dim iBnX(0) As Integer
-        Dim iBnY(0) As Integer
-        Dim iEbX(0) As Integer
+        Dim pnData(0) As Integer
+        Dim pnPolarity(0) As Integer
+        Dim pnDelay(0) As Integer
 
-        iBnX(0) = 1
-        iBnY(0) = 1
-        iEbX(0) = 1
-        CameraOne.FT_GetStrobe(iBnX, iBnY, iEbX)
+        pnData(0) = 1
+        pnPolarity(0) = 1
+        pnDelay(0) = 1
+        CameraOne.FT_GetStrobe(pnData, pnPolarity, pnDelay)
         ' The strobe delay is the second value, the same slot SetStrobeFunction writes.
-        TextStrobeOne.Text = iBnY(0).ToString()
+        TextStrobeOne.Text = pnPolarity(0).ToString()
 
         ' One array is reused for each read, and every Get overwrites element 0.
-        CameraOne.FT_GetShutter(iBnX)
-        TextShutterOne.Text = iBnX(0).ToString()
+        CameraOne.FT_GetShutter(pnData)
+        TextShutterOne.Text = pnData(0).ToString()
 
-        CameraOne.FT_GetGain(iBnX)
-        TextGainOne.Text = iBnX(0).ToString()
+        CameraOne.FT_GetGain(pnData)
+        TextGainOne.Text = pnData(0).ToString()
 
-        CameraOne.FT_GetDigitalShift(iBnX)
-        TextDigitalOne.Text = iBnX(0).ToString()
+        CameraOne.FT_GetDigitalShift(pnData)
+        TextDigitalOne.Text = pnData(0).ToString()
 
-        CameraOne.FT_GetTrigger(iBnX, iBnY, iEbX)
+        CameraOne.FT_GetTrigger(pnData, pnPolarity, pnDelay)
         ' Only the trigger type is cleared. 0 means off and 1 means on in SetTriggerFunction, and
         ' mode and value are sent back as read.
-        iBnX(0) = 0
+        pnData(0) = 0
 
-        CameraOne.FT_SetTrigger(iBnX(0), iBnY(0), iEbX(0))
+        CameraOne.FT_SetTrigger(pnData(0), pnPolarity(0), pnDelay(0))
         bOneTrigger = False
         bOneStrobe = False
 
@@ -302,29 +300,29 @@ Public Class Form1
 
     '初始化二的一些的参数
     Private Sub InitTwoCameraParam()
-        Dim iBnX(0) As Integer
-        Dim iBnY(0) As Integer
-        Dim iEbX(0) As Integer
+        Dim pnData(0) As Integer
+        Dim pnPolarity(0) As Integer
+        Dim pnDelay(0) As Integer
 
-        iBnX(0) = 1
-        iBnY(0) = 1
-        iEbX(0) = 1
-        CameraTwo.FT_GetStrobe(iBnX, iBnY, iEbX)
-        TextStrobeTwo.Text = iBnY(0).ToString()
+        pnData(0) = 1
+        pnPolarity(0) = 1
+        pnDelay(0) = 1
+        CameraTwo.FT_GetStrobe(pnData, pnPolarity, pnDelay)
+        TextStrobeTwo.Text = pnPolarity(0).ToString()
 
 
-        CameraTwo.FT_GetShutter(iBnX)
-        TextShutterTwo.Text = iBnX(0).ToString()
+        CameraTwo.FT_GetShutter(pnData)
+        TextShutterTwo.Text = pnData(0).ToString()
 
-        CameraTwo.FT_GetGain(iBnX)
-        TextGainTwo.Text = iBnX(0).ToString()
+        CameraTwo.FT_GetGain(pnData)
+        TextGainTwo.Text = pnData(0).ToString()
 
-        CameraTwo.FT_GetDigitalShift(iBnX)
-        TextDigitalTwo.Text = iBnX(0).ToString()
+        CameraTwo.FT_GetDigitalShift(pnData)
+        TextDigitalTwo.Text = pnData(0).ToString()
 
-        CameraTwo.FT_GetTrigger(iBnX, iBnY, iEbX)
-        iBnX(0) = 0
-        CameraTwo.FT_SetTrigger(iBnX(0), iBnY(0), iEbX(0))
+        CameraTwo.FT_GetTrigger(pnData, pnPolarity, pnDelay)
+        pnData(0) = 0
+        CameraTwo.FT_SetTrigger(pnData(0), pnPolarity(0), pnDelay(0))
         bTwoTrigger = False
 
         bTwoStrobe = False
@@ -351,7 +349,7 @@ Public Class Form1
 
 
             ' A return of 0 means success for every interface call checked in this form.
-            If 0 <> CameraOne.FT_StartCapture(2) Then
+            If 0 <> CameraOne.FT_StartCapture(IRCLR.FTIRClr.FC_CAPTURE.FC_CAPTUREMODE_PLAY) Then
                 MessageBox.Show("启动传输失败！")
                 Return
             Else
@@ -381,33 +379,31 @@ Public Class Form1
         CameraOne.FT_GetCaptureInfo(szData)
 
         Dim IntPtrData As IntPtr
-        IntPtrData = System.Runtime.InteropServices.Marshal.AllocHGlobal(Len)
-        System.Runtime.InteropServices.Marshal.FreeHGlobal(IntPtrData)
         'create IntPrt
         IntPtrData = ObjectToPtr(OnefcHardWare, szData)
         ' The ranges the set handlers check come from this structure: Feature0 for shutter,
         ' Feature1 for gain, Feature3 for digital shift and Strobe.DelayInfo for strobe delay.
-        OnefcHardWare = DirectCast(Runtime.[InteropServices].Marshal.PtrToStructure(IntPtrData, GetType(IGFCAM.FC_HARDWARE)), IGFCAM.FC_HARDWARE)
+        OnefcHardWare = DirectCast(System.Runtime.InteropServices.Marshal.PtrToStructure(IntPtrData, GetType(IGFCAM.FC_HARDWARE)), IGFCAM.FC_HARDWARE)
 
         ' Frees the block allocated by ObjectToPtr.
         System.Runtime.InteropServices.Marshal.FreeHGlobal(IntPtrData)
 
 
-        Dim iBnX As Integer()
-        Dim iBnY As Integer()
-        Dim iEbX As Integer()
-        Dim iEbY As Integer()
+        Dim nOffsetX As Integer()
+        Dim nOffsetY As Integer()
+        Dim nW As Integer()
+        Dim nH As Integer()
 
-        iBnX = New Integer() {0}
-        iBnY = New Integer() {0}
-        iEbX = New Integer() {0}
-        iEbY = New Integer() {0}
+        nOffsetX = New Integer() {0}
+        nOffsetY = New Integer() {0}
+        nW = New Integer() {0}
+        nH = New Integer() {0}
 
-        ' Reads the full image window. The end values are kept as width and height.
-        CameraOne.FT_GetImage(iBnX, iBnY, iEbX, iEbY)
+        ' Reads the full image window; the last two values are its width and height.
+        CameraOne.FT_GetImage(nOffsetX, nOffsetY, nW, nH)
 
-        CameraOneWidth = iEbX(0)
-        CameraOneHeight = iEbY(0)
+        CameraOneWidth = nW(0)
+        CameraOneHeight = nH(0)
         ReDim pOneData(CameraOneWidth * CameraOneHeight)
         ReDim pOneRgb(CameraOneWidth * CameraOneHeight * 3)
 
@@ -433,7 +429,7 @@ Public Class Form1
         TimerCamOne.Enabled = True
 
         '摄像头开始传输
-        If CameraOne.FT_StartCapture(2) <> 0 Then
+        If CameraOne.FT_StartCapture(IRCLR.FTIRClr.FC_CAPTURE.FC_CAPTUREMODE_PLAY) <> 0 Then
             TimerCamOne.Enabled = False
             CameraOne.FT_CloseCamera()
             bOneOpen = False
@@ -474,25 +470,25 @@ Public Class Form1
     '参数：fType 类型
     '参数：nValue 值 
     Private Function SetFeatureFunction(ByVal Camera As IRCLR.FTIRClrInterface, ByVal fType As IGFCAM.FC_PARAMTER, ByVal nValue As Integer) As Integer
-        Dim iBnX As Integer()
-        iBnX = New Integer() {1}
+        Dim pnData As Integer()
+        pnData = New Integer() {1}
 
         If fType = IGFCAM.FC_PARAMTER.Shutter Then
             Camera.FT_SetShutter(nValue)
-            Camera.FT_GetShutter(iBnX)
+            Camera.FT_GetShutter(pnData)
         End If
 
         If fType = IGFCAM.FC_PARAMTER.Gain Then
             Camera.FT_SetGain(nValue)
-            Camera.FT_GetGain(iBnX)
+            Camera.FT_GetGain(pnData)
         End If
 
         If fType = IGFCAM.FC_PARAMTER.DigitalShift Then
             Camera.FT_SetDigitalShift(nValue)
-            Camera.FT_GetDigitalShift(iBnX)
+            Camera.FT_GetDigitalShift(pnData)
         End If
 
-        Return iBnX(0)
+        Return pnData(0)
 
     End Function
 
@@ -651,7 +647,7 @@ Public Class Form1
 
         If bTwoOpen = True And bTwoCapture = False Then
 
-            If 0 <> CameraTwo.FT_StartCapture(2) Then
+            If 0 <> CameraTwo.FT_StartCapture(IRCLR.FTIRClr.FC_CAPTURE.FC_CAPTUREMODE_PLAY) Then
                 MessageBox.Show("启动传输失败！")
                 Return
             Else
@@ -679,27 +675,25 @@ Public Class Form1
         CameraTwo.FT_GetCaptureInfo(szData)
 
         Dim IntPtrData As IntPtr
-        IntPtrData = System.Runtime.InteropServices.Marshal.AllocHGlobal(Len)
-        System.Runtime.InteropServices.Marshal.FreeHGlobal(IntPtrData)
         IntPtrData = ObjectToPtr(TwofcHardWare, szData)
-        TwofcHardWare = DirectCast(Runtime.[InteropServices].Marshal.PtrToStructure(IntPtrData, GetType(IGFCAM.FC_HARDWARE)), IGFCAM.FC_HARDWARE)
+        TwofcHardWare = DirectCast(System.Runtime.InteropServices.Marshal.PtrToStructure(IntPtrData, GetType(IGFCAM.FC_HARDWARE)), IGFCAM.FC_HARDWARE)
         System.Runtime.InteropServices.Marshal.FreeHGlobal(IntPtrData)
 
 
-        Dim iBnX As Integer()
-        Dim iBnY As Integer()
-        Dim iEbX As Integer()
-        Dim iEbY As Integer()
+        Dim nOffsetX As Integer()
+        Dim nOffsetY As Integer()
+        Dim nW As Integer()
+        Dim nH As Integer()
 
-        iBnX = New Integer() {0}
-        iBnY = New Integer() {0}
-        iEbX = New Integer() {0}
-        iEbY = New Integer() {0}
+        nOffsetX = New Integer() {0}
+        nOffsetY = New Integer() {0}
+        nW = New Integer() {0}
+        nH = New Integer() {0}
 
-        CameraTwo.FT_GetImage(iBnX, iBnY, iEbX, iEbY)
+        CameraTwo.FT_GetImage(nOffsetX, nOffsetY, nW, nH)
 
-        CameraTwoWidth = iEbX(0)
-        CameraTwoHeight = iEbY(0)
+        CameraTwoWidth = nW(0)
+        CameraTwoHeight = nH(0)
         ReDim pTwoData(CameraTwoWidth * CameraTwoHeight)
         ReDim pTwoRgb(CameraTwoWidth * CameraTwoHeight * 3)
 
@@ -723,7 +717,7 @@ Public Class Form1
         TimerCamTwo.Enabled = True
 
         '摄像头开始传输
-        If CameraTwo.FT_StartCapture(2) <> 0 Then
+        If CameraTwo.FT_StartCapture(IRCLR.FTIRClr.FC_CAPTURE.FC_CAPTUREMODE_PLAY) <> 0 Then
             TimerCamTwo.Enabled = False
             CameraTwo.FT_CloseCamera()
             bTwoOpen = False

@@ -483,7 +483,7 @@ namespace TalriFen
             Camera.FT_GetTrigger(NE, NI, NP);
 
             NE[0] = bPresent ? (int)FTIRClr.FC_TRIGGER_ENABLE.TRIGGER_PRESENT : (int)FTIRClr.FC_TRIGGER_ENABLE.TRIGGER_FREE;
-            NI[0] = (int)Source;
+            NI[0] = Source;
             if (Camera.FT_SetTrigger(NE[0], NI[0], NP[0]) != 0)
             {
                 MessageBox.Show("设置外触发参数失败");

@@ -106,10 +106,10 @@ namespace CameraDemo
       public IntPtr ObjectToPtr(object MyObject, byte[] szByte)
       {
           int iSize = Marshal.SizeOf(MyObject);
-          IntPtr ptrMemeryObject = Marshal.AllocHGlobal(iSize);
-          Marshal.StructureToPtr(MyObject, ptrMemeryObject, true);
-          Marshal.Copy(szByte, 0, ptrMemeryObject, iSize);
-          return ptrMemeryObject;
+          IntPtr ptrMemoryObject = Marshal.AllocHGlobal(iSize);
+          Marshal.StructureToPtr(MyObject, ptrMemoryObject, true);
+          Marshal.Copy(szByte, 0, ptrMemoryObject, iSize);
+          return ptrMemoryObject;
       }
          
         // 初始化相机参数
@@ -160,7 +160,7 @@ namespace CameraDemo
             }
             if ((true == bOpenCamera) && (false == bCapture))
             {
-                if (FTIRCamera.FT_StartCapture(2) != 0)
+                if (FTIRCamera.FT_StartCapture((int)FTIRClr.FC_CAPTURE.FC_CAPTUREMODE_PLAY) != 0)
                 {
                     MessageBox.Show("启动传输失败!");
                     return;
@@ -181,9 +181,9 @@ namespace CameraDemo
             // struct's unmanaged image and marshalled back.
             byte[] pImageData = new byte[Marshal.SizeOf(fcHardWare)];
             FTIRCamera.FT_GetCaptureInfo(pImageData);
-            IntPtr fff = ObjectToPtr(fcHardWare, pImageData);
-            fcHardWare = (FC_HARDWARE)Marshal.PtrToStructure(fff, typeof(FC_HARDWARE));
-            System.Runtime.InteropServices.Marshal.FreeHGlobal(fff);
+            IntPtr pHardWarePtr = ObjectToPtr(fcHardWare, pImageData);
+            fcHardWare = (FC_HARDWARE)Marshal.PtrToStructure(pHardWarePtr, typeof(FC_HARDWARE));
+            System.Runtime.InteropServices.Marshal.FreeHGlobal(pHardWarePtr);
             // 转换时的的bayer格式
             switch (fcHardWare.Video.ucColorFilter)
             {
@@ -218,7 +218,7 @@ namespace CameraDemo
             this.timerCam.Interval = 14;
             // The timer ticks on the UI thread, so no tick runs before this handler returns.
             this.timerCam.Enabled = true;
-            if (FTIRCamera.FT_StartCapture(2) != 0)
+            if (FTIRCamera.FT_StartCapture((int)FTIRClr.FC_CAPTURE.FC_CAPTUREMODE_PLAY) != 0)
             {
                 this.timerCam.Enabled = false;
                 FTIRCamera.FT_CloseCamera();

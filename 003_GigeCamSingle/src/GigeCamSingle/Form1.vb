@@ -147,9 +147,9 @@ Public Class Form1
         Dim nW As Int32() = {1}
         Dim nH As Int32() = {1}
         FTIRCamera.FT_SetImage(nOffsetX(0), nOffsetY(0), nWidth, nHeight)
-        FTIRCamera.FT_GetImage(nOffsetX, nOffsetY, nH, nW)
-        TBImageWidth.Text = nH(0).ToString()
-        TBImageHeight.Text = nW(0).ToString()
+        FTIRCamera.FT_GetImage(nOffsetX, nOffsetY, nW, nH)
+        TBImageWidth.Text = nW(0).ToString()
+        TBImageHeight.Text = nH(0).ToString()
     End Sub
 
     Private Sub BTOpenCamera_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTOpenCamera.Click
@@ -159,7 +159,7 @@ Public Class Form1
             Return
         End If
         If bOpenCamera And bCapture = False Then
-            If 0 <> FTIRCamera.FT_StartCapture(2) Then
+            If 0 <> FTIRCamera.FT_StartCapture(FTIRClr.FC_CAPTURE.FC_CAPTUREMODE_PLAY) Then
                 MessageBox.Show("启动传输失败！")
                 Return
             End If
@@ -185,8 +185,6 @@ Public Class Form1
         ' the first Size of them.
         ReDim pFc_HardWare(Size)
         FTIRCamera.FT_GetCaptureInfo(pFc_HardWare)
-        pFc_HardWarePtr = Marshal.AllocHGlobal(Size)
-        Marshal.FreeHGlobal(pFc_HardWarePtr)
         pFc_HardWarePtr = ObjectToPtr(fcHardWare, pFc_HardWare)
         ' Copies the raw capture info into fcHardWare, whose Feature and Strobe limits the range
         ' checks below rely on.
@@ -215,7 +213,7 @@ Public Class Form1
         ' 14 ms gives at most about 71 ticks a second.
         TimerCam.Interval = 14                  '绘图定时器
         TimerCam.Enabled = True
-        If 0 <> FTIRCamera.FT_StartCapture(2) Then                        '启动采集异步传输
+        If 0 <> FTIRCamera.FT_StartCapture(FTIRClr.FC_CAPTURE.FC_CAPTUREMODE_PLAY) Then                        '启动采集异步传输
             TimerCam.Enabled = False
             FTIRCamera.FT_CloseCamera()
             bOpenCamera = False
