@@ -8,7 +8,7 @@ internal partial class Module1
 	/// Negative HRESULTs are failures and are turned into a COM error; zero and positive success
 	/// codes pass through silently.
 	/// </summary>
-	internal static void bsh(int hr)
+	internal static void CheckComError(int hr)
 	{
 		if (hr < 0)
 		{
@@ -21,29 +21,29 @@ internal partial class Module1
 	/// goes up. Both holders must later release it.
 	/// </summary>
 	[SpecialName]
-	internal unsafe static _bstr_t* bsi(_bstr_t* target, _bstr_t* source)
+	internal unsafe static _bstr_t* BstrAssign(_bstr_t* target, _bstr_t* source)
 	{
 		*(int*)target = *(int*)source;
-		bsn(target);
+		BstrAddRef(target);
 		return target;
 	}
 
-	internal unsafe static void bsj(_bstr_t* str)
+	internal unsafe static void BstrDestroy(_bstr_t* str)
 	{
-		bso(str);
+		BstrFree(str);
 	}
 
-	internal unsafe static char* bsl(_bstr_t* str)
+	internal unsafe static char* BstrToWideString(_bstr_t* str)
 	{
 		// An empty _bstr_t holds a null data pointer and yields a null string. Otherwise the wide
 		// string pointer is the first field of Data_t.
-		int result = ((*(int*)str == 0) ? 0 : (*(int*)bss((_bstr_t.Data_t*)(*(int*)str))));
+		int result = ((*(int*)str == 0) ? 0 : (*(int*)BstrDataGetWString((_bstr_t.Data_t*)(*(int*)str))));
 		return (char*)result;
 	}
 
-	internal unsafe static char* bsm(_bstr_t* str)
+	internal unsafe static char* BstrToWideStringConst(_bstr_t* str)
 	{
-		int result = ((*(int*)str == 0) ? 0 : (*(int*)bss((_bstr_t.Data_t*)(*(int*)str))));
+		int result = ((*(int*)str == 0) ? 0 : (*(int*)BstrDataGetWString((_bstr_t.Data_t*)(*(int*)str))));
 		return (char*)result;
 	}
 
@@ -51,22 +51,22 @@ internal partial class Module1
 	/// Adds one reference to the shared block. A null block is skipped, so empty strings need no
 	/// special case.
 	/// </summary>
-	internal unsafe static void bsn(_bstr_t* str)
+	internal unsafe static void BstrAddRef(_bstr_t* str)
 	{
 		if (*(int*)str != 0)
 		{
-			bsq((_bstr_t.Data_t*)(*(int*)str));
+			BstrDataAddRef((_bstr_t.Data_t*)(*(int*)str));
 		}
 	}
 
 	/// <summary>
 	/// Drops this holder's reference and nulls the pointer, so a second release is a no-op.
 	/// </summary>
-	internal unsafe static void bso(_bstr_t* str)
+	internal unsafe static void BstrFree(_bstr_t* str)
 	{
 		if (*(int*)str != 0)
 		{
-			bsr((_bstr_t.Data_t*)(*(int*)str));
+			BstrDataRelease((_bstr_t.Data_t*)(*(int*)str));
 			*(int*)str = 0;
 		}
 	}
@@ -75,7 +75,7 @@ internal partial class Module1
 	/// Data_t layout: wide string at offset 0, cached narrow copy at 4 (starts empty), reference
 	/// count at 8 (starts at 1 for the creator).
 	/// </summary>
-	internal unsafe static _bstr_t.Data_t* bsp(_bstr_t.Data_t* data, sbyte* s)
+	internal unsafe static _bstr_t.Data_t* BstrDataInit(_bstr_t.Data_t* data, sbyte* s)
 	{
 		*(int*)((byte*)data + 4) = 0;
 		*(int*)((byte*)data + 8) = 1;
@@ -83,7 +83,7 @@ internal partial class Module1
 		return data;
 	}
 
-	internal unsafe static _bstr_t.Data_t* bsp(_bstr_t.Data_t* data, char* s)
+	internal unsafe static _bstr_t.Data_t* BstrDataInit(_bstr_t.Data_t* data, char* s)
 	{
 		*(int*)((byte*)data + 4) = 0;
 		*(int*)((byte*)data + 8) = 1;
@@ -97,7 +97,7 @@ internal partial class Module1
 		return data;
 	}
 
-	internal unsafe static _bstr_t.Data_t* bsp(_bstr_t.Data_t* data, char* bstr, [MarshalAs(UnmanagedType.U1)] bool fCopy)
+	internal unsafe static _bstr_t.Data_t* BstrDataInit(_bstr_t.Data_t* data, char* bstr, [MarshalAs(UnmanagedType.U1)] bool fCopy)
 	{
 		*(int*)((byte*)data + 4) = 0;
 		*(int*)((byte*)data + 8) = 1;
@@ -118,45 +118,45 @@ internal partial class Module1
 		return data;
 	}
 
-	internal unsafe static uint bsq(_bstr_t.Data_t* data)
+	internal unsafe static uint BstrDataAddRef(_bstr_t.Data_t* data)
 	{
 		InterlockedIncrement((int*)((byte*)data + 8));
 		return (uint)(*(int*)((byte*)data + 8));
 	}
 
 	/// <summary>
-	/// When the last reference goes, btc frees both strings and then the block itself (flag 1 means
+	/// When the last reference goes, BstrDataDelete frees both strings and then the block itself (flag 1 means
 	/// delete). The count is returned after the decrement.
 	/// </summary>
-	internal unsafe static uint bsr(_bstr_t.Data_t* data)
+	internal unsafe static uint BstrDataRelease(_bstr_t.Data_t* data)
 	{
 		uint count = (uint)InterlockedDecrement((int*)((byte*)data + 8));
 		if (count == 0 && data != null)
 		{
-			btc(data, 1u);
+			BstrDataDelete(data, 1u);
 		}
 		return count;
 	}
 
-	internal unsafe static char** bss(_bstr_t.Data_t* data)
+	internal unsafe static char** BstrDataGetWString(_bstr_t.Data_t* data)
 	{
 		return (char**)data;
 	}
 
-	internal unsafe static void* bst(uint sz)
+	internal unsafe static void* BstrDataAllocate(uint sz)
 	{
 		return @new(sz);
 	}
 
-	internal unsafe static void bsu(_bstr_t.Data_t* data)
+	internal unsafe static void BstrDataDestroy(_bstr_t.Data_t* data)
 	{
-		bsv(data);
+		BstrDataFree(data);
 	}
 
 	/// <summary>
 	/// Frees the wide string and the cached narrow copy independently. Either may be absent.
 	/// </summary>
-	internal unsafe static void bsv(_bstr_t.Data_t* data)
+	internal unsafe static void BstrDataFree(_bstr_t.Data_t* data)
 	{
 		if (*(int*)data != 0)
 		{
@@ -168,17 +168,17 @@ internal partial class Module1
 		}
 	}
 
-	internal unsafe static _variant_t* bsw(_variant_t* variant)
+	internal unsafe static _variant_t* VariantInitFrom(_variant_t* variant)
 	{
 		VariantInit((tagVARIANT*)variant);
 		return variant;
 	}
 
 	[SpecialName]
-	internal unsafe static _variant_t* bsw(_variant_t* variant, _variant_t* varSrc)
+	internal unsafe static _variant_t* VariantInitFrom(_variant_t* variant, _variant_t* varSrc)
 	{
 		VariantInit((tagVARIANT*)variant);
-		bsh(VariantCopy((tagVARIANT*)variant, (tagVARIANT*)varSrc));
+		CheckComError(VariantCopy((tagVARIANT*)variant, (tagVARIANT*)varSrc));
 		return variant;
 	}
 
@@ -186,12 +186,12 @@ internal partial class Module1
 	/// Without fCopy the 16-byte VARIANT is moved bitwise and the source's type is set to VT_EMPTY
 	/// (0). That way only the destination owns any BSTR or interface inside.
 	/// </summary>
-	internal unsafe static _variant_t* bsw(_variant_t* variant, tagVARIANT* varSrc, [MarshalAs(UnmanagedType.U1)] bool fCopy)
+	internal unsafe static _variant_t* VariantInitFrom(_variant_t* variant, tagVARIANT* varSrc, [MarshalAs(UnmanagedType.U1)] bool fCopy)
 	{
 		if (fCopy)
 		{
 			VariantInit((tagVARIANT*)variant);
-			bsh(VariantCopy((tagVARIANT*)variant, varSrc));
+			CheckComError(VariantCopy((tagVARIANT*)variant, varSrc));
 		}
 		else
 		{
@@ -205,7 +205,7 @@ internal partial class Module1
 	/// Type 8 is VT_BSTR. The same out-of-memory rule applies as for strings: null is an error only
 	/// for a non-null source.
 	/// </summary>
-	internal unsafe static _variant_t* bsw(_variant_t* variant, char* pSrc)
+	internal unsafe static _variant_t* VariantInitFrom(_variant_t* variant, char* pSrc)
 	{
 		*(ushort*)variant = 8;
 		*(int*)((byte*)variant + 8) = (int)SysAllocString(pSrc);
@@ -217,16 +217,16 @@ internal partial class Module1
 	}
 
 	/// <summary>
-	/// VariantCopy clears the destination first, so unlike bsw this is meant for an already
+	/// VariantCopy clears the destination first, so unlike VariantInitFrom this is meant for an already
 	/// initialised variant.
 	/// </summary>
-	internal unsafe static _variant_t* bsx(_variant_t* variant, _variant_t* varSrc)
+	internal unsafe static _variant_t* VariantAssign(_variant_t* variant, _variant_t* varSrc)
 	{
-		bsh(VariantCopy((tagVARIANT*)variant, (tagVARIANT*)varSrc));
+		CheckComError(VariantCopy((tagVARIANT*)variant, (tagVARIANT*)varSrc));
 		return variant;
 	}
 
-	internal unsafe static void bsy(_variant_t* variant, ushort vartype, _variant_t* pSrc)
+	internal unsafe static void VariantChangeTypeChecked(_variant_t* variant, ushort vartype, _variant_t* pSrc)
 	{
 		if (pSrc == null)
 		{
@@ -236,18 +236,18 @@ internal partial class Module1
 		// VariantChangeType and throws on failure.
 		if (variant != pSrc || vartype != *(ushort*)variant)
 		{
-			bsh(VariantChangeType((tagVARIANT*)variant, (tagVARIANT*)pSrc, 0, vartype));
+			CheckComError(VariantChangeType((tagVARIANT*)variant, (tagVARIANT*)pSrc, 0, vartype));
 		}
 	}
 
-	internal unsafe static void bsz(_variant_t* variant)
+	internal unsafe static void VariantDestroy(_variant_t* variant)
 	{
 		VariantClear((tagVARIANT*)variant);
 	}
 
-	internal unsafe static void* btc(_bstr_t.Data_t* data, uint flags)
+	internal unsafe static void* BstrDataDelete(_bstr_t.Data_t* data, uint flags)
 	{
-		bsu(data);
+		BstrDataDestroy(data);
 		if ((flags & 1) != 0)
 		{
 			delete((void*)data);
@@ -262,31 +262,31 @@ internal partial class Module1
 
 	/// <summary>
 	/// The length is reserved before copying, and the copy uses the new string's length. Zeroing
-	/// the rep pointer first keeps btr from treating garbage as an existing buffer.
+	/// the rep pointer first keeps XmlStringInit from treating garbage as an existing buffer.
 	/// </summary>
 	[SpecialName]
-	internal unsafe static TiXmlString* bto(TiXmlString* xmlString, TiXmlString* copy)
+	internal unsafe static TiXmlString* XmlStringCopy(TiXmlString* xmlString, TiXmlString* copy)
 	{
 		*(int*)xmlString = 0;
-		btr(xmlString, btq(copy));
-		memcpy((void*)bts(xmlString), (void*)btp(copy), btq(xmlString));
+		XmlStringInit(xmlString, btq(copy));
+		memcpy((void*)XmlStringStart(xmlString), (void*)XmlStringCStr(copy), btq(xmlString));
 		return xmlString;
 	}
 
 	/// <summary>
 	/// Character data starts 8 bytes past the rep pointer, after its size fields.
 	/// </summary>
-	internal unsafe static sbyte* btp(TiXmlString* xmlString)
+	internal unsafe static sbyte* XmlStringCStr(TiXmlString* xmlString)
 	{
 		return (sbyte*)((byte*)(*(int*)xmlString + 8));
 	}
 
-	internal unsafe static void btr(TiXmlString* xmlString, uint sz)
+	internal unsafe static void XmlStringInit(TiXmlString* xmlString, uint sz)
 	{
-		btr(xmlString, sz, sz);
+		XmlStringInit(xmlString, sz, sz);
 	}
 
-	internal unsafe static sbyte* bts(TiXmlString* xmlString)
+	internal unsafe static sbyte* XmlStringStart(TiXmlString* xmlString)
 	{
 		return (sbyte*)((byte*)(*(int*)xmlString + 8));
 	}
@@ -295,88 +295,88 @@ internal partial class Module1
 	/// These casts always return null: a plain node is never reported as the derived type. Callers
 	/// must handle null.
 	/// </summary>
-	internal unsafe static TiXmlDocument* btt(TiXmlNode* node)
+	internal unsafe static TiXmlDocument* NodeToDocument(TiXmlNode* node)
 	{
 		return null;
 	}
 
-	internal unsafe static TiXmlElement* btu(TiXmlNode* node)
+	internal unsafe static TiXmlElement* NodeToElement(TiXmlNode* node)
 	{
 		return null;
 	}
 
-	internal unsafe static TiXmlComment* btv(TiXmlNode* node)
+	internal unsafe static TiXmlComment* NodeToComment(TiXmlNode* node)
 	{
 		return null;
 	}
 
-	internal unsafe static TiXmlUnknown* btw(TiXmlNode* node)
+	internal unsafe static TiXmlUnknown* NodeToUnknown(TiXmlNode* node)
 	{
 		return null;
 	}
 
-	internal unsafe static TiXmlText* btx(TiXmlNode* node)
+	internal unsafe static TiXmlText* NodeToText(TiXmlNode* node)
 	{
 		return null;
 	}
 
-	internal unsafe static TiXmlDeclaration* bty(TiXmlNode* node)
+	internal unsafe static TiXmlDeclaration* NodeToDeclaration(TiXmlNode* node)
 	{
 		return null;
 	}
 
-	internal unsafe static TiXmlDocument* dkd(TiXmlNode* node)
+	internal unsafe static TiXmlDocument* NodeToDocumentConst(TiXmlNode* node)
 	{
 		return (TiXmlDocument*)null;
 	}
 
-	internal unsafe static TiXmlElement* dke(TiXmlNode* node)
+	internal unsafe static TiXmlElement* NodeToElementConst(TiXmlNode* node)
 	{
 		return (TiXmlElement*)null;
 	}
 
-	internal unsafe static TiXmlComment* dkf(TiXmlNode* node)
+	internal unsafe static TiXmlComment* NodeToCommentConst(TiXmlNode* node)
 	{
 		return (TiXmlComment*)null;
 	}
 
-	internal unsafe static TiXmlUnknown* dkg(TiXmlNode* node)
+	internal unsafe static TiXmlUnknown* NodeToUnknownConst(TiXmlNode* node)
 	{
 		return (TiXmlUnknown*)null;
 	}
 
-	internal unsafe static TiXmlText* dkh(TiXmlNode* node)
+	internal unsafe static TiXmlText* NodeToTextConst(TiXmlNode* node)
 	{
 		return (TiXmlText*)null;
 	}
 
-	internal unsafe static TiXmlDeclaration* dki(TiXmlNode* node)
+	internal unsafe static TiXmlDeclaration* NodeToDeclarationConst(TiXmlNode* node)
 	{
 		return (TiXmlDeclaration*)null;
 	}
 
-	internal unsafe static TiXmlText* bub(TiXmlText* text)
+	internal unsafe static TiXmlText* TextToText(TiXmlText* text)
 	{
 		return text;
 	}
 
-	internal unsafe static TiXmlText* dkj(TiXmlText* text)
+	internal unsafe static TiXmlText* TextToTextConst(TiXmlText* text)
 	{
 		return text;
 	}
 
-	internal unsafe static TiXmlUnknown* bug(TiXmlUnknown* unknown)
+	internal unsafe static TiXmlUnknown* UnknownToUnknown(TiXmlUnknown* unknown)
 	{
 		return unknown;
 	}
 
-	internal unsafe static TiXmlUnknown* dkk(TiXmlUnknown* unknown)
+	internal unsafe static TiXmlUnknown* UnknownToUnknownConst(TiXmlUnknown* unknown)
 	{
 		return unknown;
 	}
 
 	[SpecialName]
-	internal unsafe static TiXmlHandle* bui(TiXmlHandle* handle, TiXmlHandle* source)
+	internal unsafe static TiXmlHandle* XmlHandleAssign(TiXmlHandle* handle, TiXmlHandle* source)
 	{
 		*(int*)handle = *(int*)source;
 		return handle;
@@ -386,9 +386,9 @@ internal partial class Module1
 	/// Teardown order: stop acquisition, then the helper releases, then free the buffer at 1772 and
 	/// clear its pointer so a repeated close does not free it twice.
 	/// </summary>
-	internal unsafe static int bup(CGFCCamera* camera)
+	internal unsafe static int CameraClose(CGFCCamera* camera)
 	{
-		bur(camera);
+		CameraStopCapture(camera);
 		can(camera);
 		bxy(camera);
 		bxu(camera);
@@ -401,7 +401,7 @@ internal partial class Module1
 		return 0;
 	}
 
-	internal unsafe static int buq(CGFCCamera* camera, int Mode)
+	internal unsafe static int CameraStartCapture(CGFCCamera* camera, int Mode)
 	{
 		// Most entry points share this guard. The byte at 8400 must be set, or they return the
 		// same error without touching the device.
@@ -434,7 +434,7 @@ internal partial class Module1
 		return 0;
 	}
 
-	internal unsafe static int bur(CGFCCamera* camera)
+	internal unsafe static int CameraStopCapture(CGFCCamera* camera)
 	{
 		if (*(sbyte*)((byte*)camera + 8400) == 0)
 		{
@@ -449,10 +449,10 @@ internal partial class Module1
 		return 0;
 	}
 
-	internal unsafe static int but(CGFCCamera* camera, void* pNoticed, int lsize)
+	internal unsafe static int CameraSetNotice(CGFCCamera* camera, void* pNoticed, int lsize)
 	{
 		// This path checks the discovery pointer at 276 instead of the 8400 flag, so it works
-		// while a camera is found but not opened. Exactly lsize bytes are copied as given.
+		// while a camera is found CameraSetNotice not opened. Exactly lsize bytes are copied as given.
 		if (*(int*)((byte*)camera + 276) == 0)
 		{
 			return -1073684451;
@@ -492,7 +492,7 @@ internal partial class Module1
 	/// similar words below) gives "unsupported". Only after both checks is the cached value
 	/// written.
 	/// </summary>
-	internal unsafe static int bux(CGFCCamera* camera, int* pValue)
+	internal unsafe static int CameraGetShutter(CGFCCamera* camera, int* pValue)
 	{
 		if (*(sbyte*)((byte*)camera + 8400) == 0)
 		{
@@ -510,7 +510,7 @@ internal partial class Module1
 		return 0;
 	}
 
-	internal unsafe static int buz(CGFCCamera* camera, int* pValue)
+	internal unsafe static int CameraGetGain(CGFCCamera* camera, int* pValue)
 	{
 		if (*(sbyte*)((byte*)camera + 8400) == 0)
 		{
@@ -546,7 +546,7 @@ internal partial class Module1
 		return -1073684470;
 	}
 
-	internal unsafe static int bvd(CGFCCamera* camera, int* pValue)
+	internal unsafe static int CameraGetDigitalShift(CGFCCamera* camera, int* pValue)
 	{
 		if (*(sbyte*)((byte*)camera + 8400) == 0)
 		{
@@ -636,7 +636,7 @@ internal partial class Module1
 		return 0;
 	}
 
-	internal unsafe static int bvn(CGFCCamera* camera, int* pX, int* pY, int* pWidth, int* pHeight)
+	internal unsafe static int CameraGetImage(CGFCCamera* camera, int* pX, int* pY, int* pWidth, int* pHeight)
 	{
 		if (*(sbyte*)((byte*)camera + 8400) == 0)
 		{
@@ -653,7 +653,7 @@ internal partial class Module1
 		return 0;
 	}
 
-	internal unsafe static int bvp(CGFCCamera* camera, int* pMode, int* pSource, int* pPolarity)
+	internal unsafe static int CameraGetTrigger(CGFCCamera* camera, int* pMode, int* pSource, int* pPolarity)
 	{
 		if (*(sbyte*)((byte*)camera + 8400) == 0)
 		{
@@ -669,7 +669,7 @@ internal partial class Module1
 		return 0;
 	}
 
-	internal unsafe static int bvr(CGFCCamera* camera, int* pDelay)
+	internal unsafe static int CameraGetTriggerDelay(CGFCCamera* camera, int* pDelay)
 	{
 		if (*(sbyte*)((byte*)camera + 8400) == 0)
 		{
@@ -683,7 +683,7 @@ internal partial class Module1
 		return 0;
 	}
 
-	internal unsafe static int bvt(CGFCCamera* camera, int* pPolarity, int* pDelay, int* pDuration)
+	internal unsafe static int CameraGetStrobe(CGFCCamera* camera, int* pPolarity, int* pDelay, int* pDuration)
 	{
 		if (*(sbyte*)((byte*)camera + 8400) == 0)
 		{
@@ -715,7 +715,7 @@ internal partial class Module1
 		return 0;
 	}
 
-	internal unsafe static int bvx(CGFCCamera* camera, int* pPacketGap, int* pPacketDelay)
+	internal unsafe static int CameraGetPacketGap(CGFCCamera* camera, int* pPacketGap, int* pPacketDelay)
 	{
 		if (*(sbyte*)((byte*)camera + 8400) == 0)
 		{
@@ -730,7 +730,7 @@ internal partial class Module1
 		return 0;
 	}
 
-	internal unsafe static int bvy(CGFCCamera* camera, uint ulHeartBeatGap)
+	internal unsafe static int CameraSetHeartBeatGap(CGFCCamera* camera, uint ulHeartBeatGap)
 	{
 		if (*(sbyte*)((byte*)camera + 8400) == 0)
 		{
@@ -741,7 +741,7 @@ internal partial class Module1
 		return result;
 	}
 
-	internal unsafe static int bvz(CGFCCamera* camera, uint* pulHeartBeatGap)
+	internal unsafe static int CameraGetHeartBeatGap(CGFCCamera* camera, uint* pulHeartBeatGap)
 	{
 		if (*(sbyte*)((byte*)camera + 8400) == 0)
 		{
@@ -936,7 +936,7 @@ internal partial class Module1
 	/// Marks the camera (8401) before stopping, then releases resources and hands the discovery
 	/// slot back to the device manager. Clearing 276 makes later calls fail the connected check.
 	/// </summary>
-	internal unsafe static uint bwy(CGFCCamera* camera)
+	internal unsafe static uint CameraDisconnect(CGFCCamera* camera)
 	{
 		((byte*)camera)[8401] = 1;
 		byf(camera);
@@ -953,16 +953,16 @@ internal partial class Module1
 	/// unset, then run the setup steps in sequence, stopping at the first error. Any failure resets
 	/// the state twice around cax so a later attempt starts clean.
 	/// </summary>
-	internal unsafe static uint bwz(CGFCCamera* camera, _tagFC_DISCOVER* discover)
+	internal unsafe static uint CameraConnect(CGFCCamera* camera, _tagFC_DISCOVER* discover)
 	{
 		uint num = 0u;
 		cas(camera);
 		if (*(int*)((byte*)camera + 112) == 0)
 		{
-			num = bxa(camera, (_tagFC_RETURN_BROADCAST*)((byte*)discover + 16), (uint*)((byte*)discover + 8));
+			num = CameraSetAddressFromBroadcast(camera, (_tagFC_RETURN_BROADCAST*)((byte*)discover + 16), (uint*)((byte*)discover + 8));
 			if (num == 0)
 			{
-				// 248 bytes of broadcast reply are cached at 372 only after bxa accepts them.
+				// 248 bytes of broadcast reply are cached at 372 only after CameraSetAddressFromBroadcast accepts them.
 				memcpy((void*)((byte*)camera + 372), (void*)((byte*)discover + 16), 248u);
 			}
 		}
@@ -1002,7 +1002,7 @@ internal partial class Module1
 		return num;
 	}
 
-	internal unsafe static uint bxa(CGFCCamera* camera, _tagFC_RETURN_BROADCAST* broadcast, uint* hostAddress)
+	internal unsafe static uint CameraSetAddressFromBroadcast(CGFCCamera* camera, _tagFC_RETURN_BROADCAST* broadcast, uint* hostAddress)
 	{
 		uint num = 0u;
 		*(int*)((byte*)camera + 120) = *(int*)hostAddress;
@@ -1027,7 +1027,7 @@ internal partial class Module1
 	/// nMin, so nMin wins if nMin &gt; nMax. For example, 1030 with step 16 becomes 1024, and a max
 	/// of 1000 then gives 1000. A step of zero or less skips rounding.
 	/// </summary>
-	internal unsafe static uint bxk(CGFCCamera* camera, int* nValue, int nMax, int nMin, int nStep)
+	internal unsafe static uint CameraAlignValue(CGFCCamera* camera, int* nValue, int nMax, int nMin, int nStep)
 	{
 		if (nStep > 0)
 		{
@@ -1039,7 +1039,7 @@ internal partial class Module1
 		return 0u;
 	}
 
-	internal unsafe static uint bxl(CGFCCamera* camera, int* nLeft, int* nTop, int* nWidth, int* nHeight)
+	internal unsafe static uint CameraFitRegion(CGFCCamera* camera, int* nLeft, int* nTop, int* nWidth, int* nHeight)
 	{
 		// The comparison is unsigned. If the region runs past the sensor width at 1424 it is
 		// shifted left to end at that edge, keeping its width. The same is done vertically with
