@@ -47,7 +47,7 @@ internal partial class Module1 {
     }
 
     [System.Runtime.CompilerServices.SpecialName]
-    internal static unsafe std.hv* chh(std.hv* self, std.hv* other) {
+    internal static unsafe std.hv* AllocatorInit(std.hv* self, std.hv* other) {
         return self;
     }
 
@@ -917,7 +917,7 @@ internal partial class Module1 {
     internal static unsafe FC_VISION._tagFC_DISCOVER** cmv(FC_VISION._tagFC_DISCOVER** _First, FC_VISION._tagFC_DISCOVER** _Last, FC_VISION._tagFC_DISCOVER** _Dest, std.ix* _Al) {
         FC_VISION._tagFC_DISCOVER** result;
         var tag = Module1.cmt(_First, _Dest);
-        result = Module1.cnd(_First, _Last, _Dest, _Al, Module1.cnc(_First), tag);
+        result = Module1.CopyDiscoverPointers(_First, _Last, _Dest, _Al, Module1.cnc(_First), tag);
         return result;
     }
 

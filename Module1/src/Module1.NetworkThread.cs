@@ -148,7 +148,7 @@ internal unsafe partial class Module1
 
     internal static unsafe std.db* dks(std.db* self, std.db* _Right)
     {
-        std.db* result = dkr(self, cqk(_Right));
+        std.db* result = dkr(self, StringMove(_Right));
         return result;
     }
 
@@ -608,9 +608,9 @@ internal unsafe partial class Module1
         return result;
     }
 
-    internal static unsafe std.db* cqc(std.db* self, sbyte* _Ptr)
+    internal static unsafe std.db* StringAssign(std.db* self, sbyte* _Ptr)
     {
-        std.db* result = cqc(self, _Ptr, cuo(_Ptr));
+        std.db* result = StringAssign(self, _Ptr, cuo(_Ptr));
         return result;
     }
 
@@ -800,7 +800,7 @@ internal unsafe partial class Module1
             *(int*)((nint)self + 148 + i * 16 + 12) = (int)data;
 
             *(int*)((nint)self + 148 + i * 16 + 8) = 0;
-            crk((FC_VISION._FC_LIST*)((nint)self + 12), (_LIST_ENTRY*)((nint)self + 148 + i * 16));
+            ListPush((FC_VISION._FC_LIST*)((nint)self + 12), (_LIST_ENTRY*)((nint)self + 148 + i * 16));
         }
 
         cvd(self, (FC_VISION._FC_CAMERA_STATUS)0);

@@ -2,7 +2,7 @@ using System.Runtime.InteropServices;
 
 internal partial class Module1
 {
-    internal static unsafe FC_VISION._tagFC_DISCOVER** cnd(FC_VISION._tagFC_DISCOVER** _First, FC_VISION._tagFC_DISCOVER** _Last, FC_VISION._tagFC_DISCOVER** _Dest, std.ix* iterTag, FC_VISION._tagFC_DISCOVER** destTag, std._Scalar_ptr_iterator_tag scalarTag)
+    internal static unsafe FC_VISION._tagFC_DISCOVER** CopyDiscoverPointers(FC_VISION._tagFC_DISCOVER** _First, FC_VISION._tagFC_DISCOVER** _Last, FC_VISION._tagFC_DISCOVER** _Dest, std.ix* iterTag, FC_VISION._tagFC_DISCOVER** destTag, std._Scalar_ptr_iterator_tag scalarTag)
     {
         uint count = (uint)(int)(((byte*)_Last - (byte*)_First) >> 2);
         return (FC_VISION._tagFC_DISCOVER**)((byte*)memmove((void*)_Dest, (void*)_First, count * 4u) + (int)(count * 4u));
@@ -26,27 +26,27 @@ internal partial class Module1
         *(int*)((byte*)camera + 228) = 0;
     }
 
-    internal static unsafe void cng(FC_VISION.CGFCCamera* camera)
+    internal static unsafe void CameraSignalReadMemAck(FC_VISION.CGFCCamera* camera)
     {
         SetEvent(*(int*)((byte*)camera + 196));
     }
 
-    internal static unsafe void cnh(FC_VISION.CGFCCamera* camera)
+    internal static unsafe void CameraSignalWriteMemAck(FC_VISION.CGFCCamera* camera)
     {
         SetEvent(*(int*)((byte*)camera + 200));
     }
 
-    internal static unsafe void cni(FC_VISION.CGFCCamera* camera)
+    internal static unsafe void CameraSignalAck(FC_VISION.CGFCCamera* camera)
     {
         SetEvent(*(int*)((byte*)camera + 204));
     }
 
-    internal static unsafe void cnj(FC_VISION.CGFCCamera* camera)
+    internal static unsafe void CameraSignalReadRegAck(FC_VISION.CGFCCamera* camera)
     {
         SetEvent(*(int*)((byte*)camera + 208));
     }
 
-    internal static unsafe void cnk(FC_VISION.CGFCCamera* camera)
+    internal static unsafe void CameraSignalWriteRegAck(FC_VISION.CGFCCamera* camera)
     {
         SetEvent(*(int*)((byte*)camera + 212));
     }
@@ -60,7 +60,7 @@ internal partial class Module1
     {
     }
 
-    internal static unsafe uint cnt(CGigeVision* vision, byte* pBuffer, void* context)
+    internal static unsafe uint OnReadMemAck(CGigeVision* vision, byte* pBuffer, void* context)
     {
         uint status = 0u;
         FC_VISION.CGFCCamera* camera = (FC_VISION.CGFCCamera*)context;
@@ -79,13 +79,13 @@ internal partial class Module1
                 *(short*)((byte*)camera + 8840) = (short)(length - 4);
                 *(ushort*)((byte*)camera + 8834) = htons(*(ushort*)ack);
                 *(short*)((byte*)camera + 8832) = 133;
-                cng(camera);
+                CameraSignalReadMemAck(camera);
             }
         }
         return status;
     }
 
-    internal static unsafe uint cnu(CGigeVision* vision, byte* pBuffer, void* context)
+    internal static unsafe uint OnWriteMemAck(CGigeVision* vision, byte* pBuffer, void* context)
     {
         uint status = 0u;
         FC_VISION.CGFCCamera* camera = (FC_VISION.CGFCCamera*)context;
@@ -94,7 +94,7 @@ internal partial class Module1
         {
             *(ushort*)((byte*)camera + 8834) = *(ushort*)ack;
             *(short*)((byte*)camera + 8832) = 131;
-            cnh(camera);
+            CameraSignalWriteMemAck(camera);
             if (0 != *(ushort*)ack)
             {
                 status = 1u;
@@ -103,7 +103,7 @@ internal partial class Module1
         return status;
     }
 
-    internal static unsafe uint cnv(CGigeVision* vision, byte* pBuffer, void* context)
+    internal static unsafe uint OnReadRegAck(CGigeVision* vision, byte* pBuffer, void* context)
     {
         uint status = 0u;
         FC_VISION.CGFCCamera* camera = (FC_VISION.CGFCCamera*)context;
@@ -126,13 +126,13 @@ internal partial class Module1
                 *(short*)((byte*)camera + 9398) = (short)(length / 4);
                 *(ushort*)((byte*)camera + 9396) = *(ushort*)ack;
                 *(short*)((byte*)camera + 9384) = 129;
-                cnj(camera);
+                CameraSignalReadRegAck(camera);
             }
         }
         return status;
     }
 
-    internal static unsafe uint cnw(CGigeVision* vision, byte* pBuffer, void* context)
+    internal static unsafe uint OnWriteRegAck(CGigeVision* vision, byte* pBuffer, void* context)
     {
         uint status = 0u;
         FC_VISION.CGFCCamera* camera = (FC_VISION.CGFCCamera*)context;
@@ -141,7 +141,7 @@ internal partial class Module1
         {
             *(ushort*)((byte*)camera + 9412) = htons(*(ushort*)ack);
             *(short*)((byte*)camera + 9400) = 131;
-            cnk(camera);
+            CameraSignalWriteRegAck(camera);
             if (0 != *(ushort*)ack)
             {
                 if (28 == *(ushort*)((byte*)ack + 6))
@@ -154,7 +154,7 @@ internal partial class Module1
         return status;
     }
 
-    internal static unsafe uint cnx(CGigeVision* vision, byte* pBuffer, void* context)
+    internal static unsafe uint OnAck(CGigeVision* vision, byte* pBuffer, void* context)
     {
         FC_VISION.CGFCCamera* camera = (FC_VISION.CGFCCamera*)context;
         _tagFC_ACK_HEADER* ack = (_tagFC_ACK_HEADER*)pBuffer;
@@ -164,12 +164,12 @@ internal partial class Module1
             {
                 cbh(camera);
             }
-            cni(camera);
+            CameraSignalAck(camera);
         }
         return 0u;
     }
 
-    internal static unsafe CFCSocket* cny(CFCSocket* socket)
+    internal static unsafe CFCSocket* SocketInit(CFCSocket* socket)
     {
         *(int*)((byte*)socket + 36) = 0;
         *(int*)socket = 0;
@@ -179,12 +179,12 @@ internal partial class Module1
         return socket;
     }
 
-    internal static unsafe void cnz(CFCSocket* socket)
+    internal static unsafe void SocketDestroy(CFCSocket* socket)
     {
-        cob(socket);
+        SocketClose(socket);
     }
 
-    internal static unsafe uint cob(CFCSocket* socket)
+    internal static unsafe uint SocketClose(CFCSocket* socket)
     {
         if (0 != *(int*)socket)
         {
@@ -196,7 +196,7 @@ internal partial class Module1
         return 0u;
     }
 
-    internal static unsafe uint coc(CFCSocket* socket, sbyte* szbuffer, uint ulSize)
+    internal static unsafe uint SocketSend(CFCSocket* socket, sbyte* szbuffer, uint ulSize)
     {
         uint status = 0u;
         int result = sendto((uint)*(int*)socket, szbuffer, (int)ulSize, 0, (sockaddr*)((byte*)socket + 4), 16);
@@ -208,12 +208,12 @@ internal partial class Module1
         return status;
     }
 
-    internal static unsafe uint cod(CFCSocket* socket, sbyte* szbuffer, uint ulSize, uint ulTime)
+    internal static unsafe uint SocketSendRetry(CFCSocket* socket, sbyte* szbuffer, uint ulSize, uint ulTime)
     {
         uint status = 0u;
         for (int attempt = 0; (uint)attempt < ulTime; attempt++)
         {
-            status = coc(socket, szbuffer, ulSize);
+            status = SocketSend(socket, szbuffer, ulSize);
             if (0u == status)
             {
                 break;
@@ -222,7 +222,7 @@ internal partial class Module1
         return status;
     }
 
-    internal static unsafe void coe(sbyte* cSrc, char* wDest, int srcsize)
+    internal static unsafe void AnsiToWide(sbyte* cSrc, char* wDest, int srcsize)
     {
         if (wDest == null || cSrc == null)
         {
@@ -254,7 +254,7 @@ internal partial class Module1
         dik((void*)wide);
     }
 
-    internal static unsafe void cof(char* wSrc, sbyte* cDest, int srclength)
+    internal static unsafe void WideToAnsi(char* wSrc, sbyte* cDest, int srclength)
     {
         if (cDest == null || wSrc == null)
         {
@@ -279,29 +279,29 @@ internal partial class Module1
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static bool cog(sbyte c)
+    internal static bool IsHexDigit(sbyte c)
     {
         return (c >= 48 && c <= 57) || (c >= 65 && c <= 70) || (c >= 97 && c <= 102);
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static bool coh(sbyte c)
+    internal static bool IsUpper(sbyte c)
     {
         return c >= 65 && c <= 90;
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static bool coi(sbyte c)
+    internal static bool IsLower(sbyte c)
     {
         return c >= 97 && c <= 122;
     }
 
-    internal static sbyte coj(sbyte c)
+    internal static sbyte ToLower(sbyte c)
     {
         return (sbyte)(c + 32);
     }
 
-    internal static sbyte cok(sbyte c)
+    internal static sbyte ToUpper(sbyte c)
     {
         return (sbyte)(c - 32);
     }
@@ -313,7 +313,7 @@ internal partial class Module1
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool cop(sbyte* chr)
+    internal static unsafe bool IsHexString(sbyte* chr)
     {
         if (chr == null)
         {
@@ -322,7 +322,7 @@ internal partial class Module1
         int length = (int)strlen(chr);
         for (int i = 0; i < length; i++)
         {
-            bool isHex = cog(*chr);
+            bool isHex = IsHexDigit(*chr);
             chr++;
             if (!isHex)
             {
@@ -333,37 +333,37 @@ internal partial class Module1
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool coq(std.dc* str)
+    internal static unsafe bool FileExists(std.dc* str)
     {
         return PathFileExistsW(cha(str)) != 0;
     }
 
-    internal static unsafe uint cou(std.dc* str)
+    internal static unsafe uint WStringSize(std.dc* str)
     {
         return (uint)*(int*)((byte*)str + 16);
     }
 
-    internal static unsafe uint cov(std.dc* str, char* _Ptr, uint _Off)
+    internal static unsafe uint WStringFindLastOf(std.dc* str, char* _Ptr, uint _Off)
     {
-        return cov(str, _Ptr, _Off, cgy(_Ptr));
+        return WStringFindLastOf(str, _Ptr, _Off, cgy(_Ptr));
     }
 
-    internal static unsafe int cpb(std.jf* buffer)
+    internal static unsafe int StringBufUnderflow(std.jf* buffer)
     {
         std.jg* streamBuffer = (std.jg*)buffer;
         int* seekHigh = (int*)((byte*)buffer + 60);
         int result;
         if (djf(streamBuffer) == null)
         {
-            result = cpx();
+            result = Eof();
         }
         else if (djf(streamBuffer) < diq(streamBuffer))
         {
-            result = cpt(djf(streamBuffer));
+            result = CharToInt(djf(streamBuffer));
         }
         else if ((*(int*)((byte*)buffer + 64) & 4) != 0 || djh(streamBuffer) == null || (djh(streamBuffer) <= djf(streamBuffer) && !((uint)*seekHigh > (uint)djf(streamBuffer))))
         {
-            result = cpx();
+            result = Eof();
         }
         else
         {
@@ -372,12 +372,12 @@ internal partial class Module1
                 *seekHigh = (int)djh(streamBuffer);
             }
             dis(streamBuffer, dio(streamBuffer), djf(streamBuffer), (sbyte*)*seekHigh);
-            result = cpt(djf(streamBuffer));
+            result = CharToInt(djf(streamBuffer));
         }
         return result;
     }
 
-    internal static unsafe uint cov(std.dc* str, char* _Ptr, uint _Off, uint _Count)
+    internal static unsafe uint WStringFindLastOf(std.dc* str, char* _Ptr, uint _Off, uint _Count)
     {
         uint size = (uint)*(int*)((byte*)str + 16);
         if (0u < _Count && 0u < size)
@@ -400,14 +400,14 @@ internal partial class Module1
         return uint.MaxValue;
     }
 
-    internal static unsafe void cph(std.jf* buffer)
+    internal static unsafe void StringBufTidy(std.jf* buffer)
     {
         std.jg* streamBuffer = (std.jg*)buffer;
         int* state = (int*)((byte*)buffer + 64);
         if ((*state & 1) != 0)
         {
             sbyte* end = djh(streamBuffer) != null ? dit(streamBuffer) : diq(streamBuffer);
-            cqy((std.hv*)((byte*)buffer + 68), dio(streamBuffer), (uint)(end - dio(streamBuffer)));
+            AllocatorDeallocate((std.hv*)((byte*)buffer + 68), dio(streamBuffer), (uint)(end - dio(streamBuffer)));
         }
         dis(streamBuffer, null, null, null);
         diu(streamBuffer, null, null);
@@ -415,7 +415,7 @@ internal partial class Module1
         *state = *state & -2;
     }
 
-    internal static unsafe void cpi(std.jf* buffer, sbyte* _Ptr, uint _Count, int _State)
+    internal static unsafe void StringBufInit(std.jf* buffer, sbyte* _Ptr, uint _Count, int _State)
     {
         int* state = (int*)((byte*)buffer + 64);
         *(int*)((byte*)buffer + 60) = 0;
@@ -423,8 +423,8 @@ internal partial class Module1
         if (_Count != 0u && (*state & 6) != 6)
         {
             std.jg* streamBuffer = (std.jg*)buffer;
-            sbyte* data = cqw((std.hv*)((byte*)buffer + 68), _Count);
-            crb(data, _Ptr, _Count);
+            sbyte* data = AllocatorAllocate((std.hv*)((byte*)buffer + 68), _Count);
+            CharCopy(data, _Ptr, _Count);
             *(int*)((byte*)buffer + 60) = (int)(data + _Count);
             if ((*state & 4) == 0)
             {
@@ -443,7 +443,7 @@ internal partial class Module1
         }
     }
 
-    internal static unsafe int cpj(std.jf* buffer, int _Mode)
+    internal static unsafe int StringBufGetState(std.jf* buffer, int _Mode)
     {
         int state = 0;
         if ((_Mode & 1) == 0)
@@ -465,124 +465,124 @@ internal partial class Module1
         return state;
     }
 
-    internal static unsafe std.jk* cpk(std.jk* _Istr, std.db* _Str)
+    internal static unsafe std.jk* ReadStringFromStream(std.jk* _Istr, std.db* _Str)
     {
-        return dkq(cpl(_Istr), _Str);
+        return dkq(IstreamMove(_Istr), _Str);
     }
 
-    internal static unsafe std.jk* cpl(std.jk* _Arg)
+    internal static unsafe std.jk* IstreamMove(std.jk* _Arg)
     {
         return _Arg;
     }
 
-    internal static unsafe std.db* cpm(std.db* str, uint _Count, sbyte _Ch)
+    internal static unsafe std.db* StringAppend(std.db* str, uint _Count, sbyte _Ch)
     {
-        if (apl - cqo(str) <= _Count)
+        if (apl - StringSize(str) <= _Count)
         {
             cqs(str);
         }
         if (0u < _Count)
         {
-            uint newSize = cqo(str) + _Count;
-            if (cra(str, newSize, false))
+            uint newSize = StringSize(str) + _Count;
+            if (StringGrow(str, newSize, false))
             {
-                cqb(str, cqo(str), _Count, _Ch);
+                cqb(str, StringSize(str), _Count, _Ch);
                 cre(str, newSize);
             }
         }
         return str;
     }
 
-    internal static unsafe void cpo(std.jk.sentry* sentry)
+    internal static unsafe void SentryDestroy(std.jk.sentry* sentry)
     {
         cpq((std.jk._Sentry_base*)sentry);
     }
 
-    internal static unsafe int cpt(sbyte* _Ch)
+    internal static unsafe int CharToInt(sbyte* _Ch)
     {
         return (byte)*_Ch;
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool cpu(sbyte* _Left, sbyte* _Right)
+    internal static unsafe bool CharEq(sbyte* _Left, sbyte* _Right)
     {
         return *_Left == *_Right;
     }
 
-    internal static unsafe sbyte cpv(int* _Meta)
+    internal static unsafe sbyte IntToChar(int* _Meta)
     {
         return (sbyte)*_Meta;
     }
 
-    internal static unsafe int cpw(int* _Meta)
+    internal static unsafe int NotEof(int* _Meta)
     {
-        if (*_Meta != cpx())
+        if (*_Meta != Eof())
         {
             return *_Meta;
         }
-        return cpx() == 0 ? 1 : 0;
+        return Eof() == 0 ? 1 : 0;
     }
 
-    internal static int cpx()
+    internal static int Eof()
     {
         return -1;
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool cpy(int* _Left, int* _Right)
+    internal static unsafe bool IntEq(int* _Left, int* _Right)
     {
         return *_Left == *_Right;
     }
 
-    internal static unsafe std.db* cpm(std.db* str, std.db* _Right, uint _Roff, uint _Count)
+    internal static unsafe std.db* StringAppend(std.db* str, std.db* _Right, uint _Roff, uint _Count)
     {
-        if (cqo(_Right) < _Roff)
+        if (StringSize(_Right) < _Roff)
         {
             cqp(str);
         }
-        uint remaining = cqo(_Right) - _Roff;
+        uint remaining = StringSize(_Right) - _Roff;
         if (remaining < _Count)
         {
             _Count = remaining;
         }
-        if (apl - cqo(str) <= _Count)
+        if (apl - StringSize(str) <= _Count)
         {
             cqs(str);
         }
         if (0u < _Count)
         {
-            uint newSize = cqo(str) + _Count;
-            if (cra(str, newSize, false))
+            uint newSize = StringSize(str) + _Count;
+            if (StringGrow(str, newSize, false))
             {
-                crb(crd(str) + cqo(str), dkt(_Right) + _Roff, _Count);
+                CharCopy(crd(str) + StringSize(str), dkt(_Right) + _Roff, _Count);
                 cre(str, newSize);
             }
         }
         return str;
     }
 
-    internal static unsafe std.db* cpm(std.db* str, std.db* _Right)
+    internal static unsafe std.db* StringAppend(std.db* str, std.db* _Right)
     {
-        return cpm(str, _Right, 0u, apl);
+        return StringAppend(str, _Right, 0u, apl);
     }
 
-    internal static unsafe std.db* cpz(std.db* str, std.db* _Right)
+    internal static unsafe std.db* StringAppendOperator(std.db* str, std.db* _Right)
     {
-        return cpm(str, _Right);
+        return StringAppend(str, _Right);
     }
 
-    internal static unsafe sbyte* cqa(sbyte* _First, uint _Count, sbyte _Ch)
+    internal static unsafe sbyte* CharAssign(sbyte* _First, uint _Count, sbyte _Ch)
     {
         return (sbyte*)memset((void*)_First, _Ch, _Count);
     }
 
-    internal static unsafe std.db* cqc(std.db* str, uint _Count, sbyte _Ch)
+    internal static unsafe std.db* StringAssign(std.db* str, uint _Count, sbyte _Ch)
     {
         if (_Count == apl)
         {
             cqs(str);
         }
-        if (cra(str, _Count, false))
+        if (StringGrow(str, _Count, false))
         {
             cqb(str, 0u, _Count, _Ch);
             cre(str, _Count);
@@ -590,169 +590,169 @@ internal partial class Module1
         return str;
     }
 
-    internal static unsafe std.ios_base* cqe(std.ios_base* _Iosbase)
+    internal static unsafe std.ios_base* IosHex(std.ios_base* _Iosbase)
     {
         djn(_Iosbase, 2048, 3584);
         return _Iosbase;
     }
 
-    internal static unsafe std.hv* cqf(std.hv* _Arg)
+    internal static unsafe std.hv* AllocatorForward(std.hv* _Arg)
     {
         return _Arg;
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool cqg(std.hv* _Left, std.hv* _Right)
+    internal static unsafe bool AllocatorEq(std.hv* _Left, std.hv* _Right)
     {
         return true;
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool cqh(std.hv* _Left, std.hv* _Right)
+    internal static unsafe bool AllocatorNotEq(std.hv* _Left, std.hv* _Right)
     {
-        return !cqg(_Left, _Right);
+        return !AllocatorEq(_Left, _Right);
     }
 
-    internal static unsafe std.hv* cqi(std.db* str, std.hv* allocator)
+    internal static unsafe std.hv* StringGetAllocator(std.db* str, std.hv* allocator)
     {
-        chh(allocator, (std.hv*)((byte*)str + 24));
+        AllocatorInit(allocator, (std.hv*)((byte*)str + 24));
         return allocator;
     }
 
-    internal static unsafe std.db* cqc(std.db* str, std.db* _Right)
+    internal static unsafe std.db* StringAssign(std.db* str, std.db* _Right)
     {
-        return cqc(str, _Right, 0u, apl);
+        return StringAssign(str, _Right, 0u, apl);
     }
 
-    internal static unsafe std.db* cqj(std.db* str, std.db* _Right)
+    internal static unsafe std.db* StringAssignOperator(std.db* str, std.db* _Right)
     {
-        return cqc(str, _Right);
+        return StringAssign(str, _Right);
     }
 
-    internal static unsafe std.db* cqk(std.db* _Arg)
+    internal static unsafe std.db* StringMove(std.db* _Arg)
     {
         return _Arg;
     }
 
-    internal static unsafe std.ia* cqm(std.ia* str, std.hv* _Al)
+    internal static unsafe std.ia* StringValInit(std.ia* str, std.hv* _Al)
     {
-        chh((std.hv*)((byte*)str + 24), _Al);
+        AllocatorInit((std.hv*)((byte*)str + 24), _Al);
         return str;
     }
 
-    internal static unsafe std.hv* chh(std.hv* allocator)
+    internal static unsafe std.hv* AllocatorInit(std.hv* allocator)
     {
         return allocator;
     }
 
-    internal static unsafe void cqn(std.ia* str)
+    internal static unsafe void StringValDestroy(std.ia* str)
     {
     }
 
-    internal static unsafe uint cqo(std.db* str)
+    internal static unsafe uint StringSize(std.db* str)
     {
         return (uint)*(int*)((byte*)str + 16);
     }
 
-    internal static unsafe sbyte* cqq(sbyte* _First1, sbyte* _First2, uint _Count)
+    internal static unsafe sbyte* CharMove(sbyte* _First1, sbyte* _First2, uint _Count)
     {
         return (sbyte*)memmove((void*)_First1, (void*)_First2, _Count);
     }
 
-    internal static unsafe std.db* cqr(std.db* str, uint _Off, uint _Count)
+    internal static unsafe std.db* StringErase(std.db* str, uint _Off, uint _Count)
     {
-        if (cqo(str) < _Off)
+        if (StringSize(str) < _Off)
         {
             cqp(str);
         }
-        if (cqo(str) - _Off < _Count)
+        if (StringSize(str) - _Off < _Count)
         {
-            _Count = cqo(str) - _Off;
+            _Count = StringSize(str) - _Off;
         }
         if (0u < _Count)
         {
-            cqq(crd(str) + _Off, crd(str) + _Off + _Count, cqo(str) - _Off - _Count);
-            uint newSize = cqo(str) - _Count;
+            CharMove(crd(str) + _Off, crd(str) + _Off + _Count, StringSize(str) - _Off - _Count);
+            uint newSize = StringSize(str) - _Count;
             cre(str, newSize);
         }
         return str;
     }
 
-    internal static unsafe std.db* cqc(std.db* str, std.db* _Right, uint _Roff, uint _Count)
+    internal static unsafe std.db* StringAssign(std.db* str, std.db* _Right, uint _Roff, uint _Count)
     {
-        if (cqo(_Right) < _Roff)
+        if (StringSize(_Right) < _Roff)
         {
             cqp(str);
         }
-        uint count = cqo(_Right) - _Roff;
+        uint count = StringSize(_Right) - _Roff;
         if (_Count < count)
         {
             count = _Count;
         }
         if (str == _Right)
         {
-            cqr(str, _Roff + count, apl);
-            cqr(str, 0u, _Roff);
+            StringErase(str, _Roff + count, apl);
+            StringErase(str, 0u, _Roff);
         }
-        else if (cra(str, count, false))
+        else if (StringGrow(str, count, false))
         {
-            crb(crd(str), dkt(_Right) + _Roff, count);
+            CharCopy(crd(str), dkt(_Right) + _Roff, count);
             cre(str, count);
         }
         return str;
     }
 
-    internal static unsafe uint cqt(std.hv* allocator)
+    internal static unsafe uint AllocatorMaxSize(std.hv* allocator)
     {
         uint max = uint.MaxValue;
         return 0u < max ? max : 1u;
     }
 
-    internal static unsafe uint cqu(std.db* str)
+    internal static unsafe uint StringMaxSize(std.db* str)
     {
-        uint max = cqt((std.hv*)((byte*)str + 24));
+        uint max = AllocatorMaxSize((std.hv*)((byte*)str + 24));
         return max <= 1u ? 1u : max - 1u;
     }
 
-    internal static unsafe sbyte* cqw(std.hv* allocator, uint _Count)
+    internal static unsafe sbyte* AllocatorAllocate(std.hv* allocator, uint _Count)
     {
         return cqv(_Count, null);
     }
 
-    internal static unsafe void cqy(std.hv* allocator, sbyte* _Ptr, uint count)
+    internal static unsafe void AllocatorDeallocate(std.hv* allocator, sbyte* _Ptr, uint count)
     {
         delete((void*)_Ptr);
     }
 
-    internal static unsafe void cqz(std.db* str, [MarshalAs(UnmanagedType.U1)] bool _Built, uint _Newsize)
+    internal static unsafe void StringTidy(std.db* str, [MarshalAs(UnmanagedType.U1)] bool _Built, uint _Newsize)
     {
         if (_Built && 16u <= (uint)*(int*)((byte*)str + 20))
         {
             sbyte* heap = *(sbyte**)str;
             if (0u < _Newsize)
             {
-                crb((sbyte*)str, heap, _Newsize);
+                CharCopy((sbyte*)str, heap, _Newsize);
             }
-            cqy((std.hv*)((byte*)str + 24), heap, (uint)(*(int*)((byte*)str + 20) + 1));
+            AllocatorDeallocate((std.hv*)((byte*)str + 24), heap, (uint)(*(int*)((byte*)str + 20) + 1));
         }
         *(int*)((byte*)str + 20) = 15;
         cre(str, _Newsize);
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool cra(std.db* str, uint _Newsize, [MarshalAs(UnmanagedType.U1)] bool _Trim)
+    internal static unsafe bool StringGrow(std.db* str, uint _Newsize, [MarshalAs(UnmanagedType.U1)] bool _Trim)
     {
-        if (cqu(str) < _Newsize)
+        if (StringMaxSize(str) < _Newsize)
         {
             cqs(str);
         }
         if ((uint)*(int*)((byte*)str + 20) < _Newsize)
         {
-            cqx(str, _Newsize, cqo(str));
+            cqx(str, _Newsize, StringSize(str));
         }
         else if (_Trim && _Newsize < 16u)
         {
-            cqz(str, true, _Newsize < cqo(str) ? _Newsize : cqo(str));
+            StringTidy(str, true, _Newsize < StringSize(str) ? _Newsize : StringSize(str));
         }
         else if (_Newsize == 0u)
         {
@@ -761,17 +761,17 @@ internal partial class Module1
         return 0u < _Newsize;
     }
 
-    internal static unsafe sbyte* crb(sbyte* _First1, sbyte* _First2, uint _Count)
+    internal static unsafe sbyte* CharCopy(sbyte* _First1, sbyte* _First2, uint _Count)
     {
         return (sbyte*)memcpy((void*)_First1, (void*)_First2, _Count);
     }
 
-    internal static unsafe void cqa(sbyte* _Left, sbyte* _Right)
+    internal static unsafe void CharAssign(sbyte* _Left, sbyte* _Right)
     {
         *_Left = *_Right;
     }
 
-    internal static unsafe void* crf(FC_VISION.CDeviceManager* manager, uint flags)
+    internal static unsafe void* DeviceManagerDelete(FC_VISION.CDeviceManager* manager, uint flags)
     {
         chm(manager);
         if ((flags & 1u) != 0u)
@@ -862,7 +862,7 @@ internal partial class Module1
         *(_LIST_ENTRY**)ListHead = Entry;
     }
 
-    internal static unsafe void cri(FC_VISION._FC_LIST* list)
+    internal static unsafe void ListLock(FC_VISION._FC_LIST* list)
     {
         if (list != null)
         {
@@ -870,7 +870,7 @@ internal partial class Module1
         }
     }
 
-    internal static unsafe void crj(FC_VISION._FC_LIST* list)
+    internal static unsafe void ListUnlock(FC_VISION._FC_LIST* list)
     {
         if (list != null)
         {
@@ -878,32 +878,32 @@ internal partial class Module1
         }
     }
 
-    internal static unsafe void crk(FC_VISION._FC_LIST* list, _LIST_ENTRY* entry)
+    internal static unsafe void ListPush(FC_VISION._FC_LIST* list, _LIST_ENTRY* entry)
     {
         if (list == null || entry == null)
         {
             return;
         }
-        cri(list);
+        ListLock(list);
         InsertHeadList((_LIST_ENTRY*)list, entry);
         *(int*)((byte*)list + 32) = *(int*)((byte*)list + 32) + 1;
-        crj(list);
+        ListUnlock(list);
     }
 
-    internal static unsafe _LIST_ENTRY* crl(FC_VISION._FC_LIST* list)
+    internal static unsafe _LIST_ENTRY* ListPop(FC_VISION._FC_LIST* list)
     {
         if (list == null)
         {
             return null;
         }
         _LIST_ENTRY* entry = null;
-        cri(list);
+        ListLock(list);
         if (0 != *(int*)((byte*)list + 32))
         {
             entry = RemoveTailList((_LIST_ENTRY*)list);
             *(int*)((byte*)list + 32) = *(int*)((byte*)list + 32) - 1;
         }
-        crj(list);
+        ListUnlock(list);
         return entry;
     }
 
