@@ -432,7 +432,7 @@ internal unsafe partial class Module1
     internal static unsafe std.jy* ctm(std.jy* self, FC_VISION._tagNetPacketInfo** _Parg, std._Container_base0* _Pvector)
     {
         *(int*)self = (int)_Parg;
-        cne((std._Iterator_base0*)self, (void*)_Pvector);
+        IteratorAdopt((std._Iterator_base0*)self, (void*)_Pvector);
         return self;
     }
 

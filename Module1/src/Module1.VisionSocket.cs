@@ -2,7 +2,7 @@ using System.Runtime.InteropServices;
 
 internal partial class Module1
 {
-    internal static unsafe FC_VISION._tagFC_DISCOVER** CopyDiscoverPointers(FC_VISION._tagFC_DISCOVER** _First, FC_VISION._tagFC_DISCOVER** _Last, FC_VISION._tagFC_DISCOVER** _Dest, std.ix* iterTag, FC_VISION._tagFC_DISCOVER** destTag, std._Scalar_ptr_iterator_tag scalarTag)
+    internal static unsafe FC_VISION._tagFC_DISCOVER** DiscoverUninitCopy(FC_VISION._tagFC_DISCOVER** _First, FC_VISION._tagFC_DISCOVER** _Last, FC_VISION._tagFC_DISCOVER** _Dest, std.ix* iterTag, FC_VISION._tagFC_DISCOVER** destTag, std._Scalar_ptr_iterator_tag scalarTag)
     {
         uint count = (uint)(int)(((byte*)_Last - (byte*)_First) >> 2);
         return (FC_VISION._tagFC_DISCOVER**)((byte*)memmove((void*)_Dest, (void*)_First, count * 4u) + (int)(count * 4u));
@@ -17,7 +17,7 @@ internal partial class Module1
         return _Where;
     }
 
-    internal static unsafe void cne(std._Iterator_base0* iterator, void* where)
+    internal static unsafe void IteratorAdopt(std._Iterator_base0* iterator, void* where)
     {
     }
 
