@@ -425,7 +425,7 @@ internal partial class Module1
 			return (int)num;
 		}
 		// The flag is set only after both start steps succeed, so a failed start can be retried.
-		num = cvd(*(int*)((byte*)camera + 72), default(_FC_CAMERA_STATUS));
+		num = UserThreadSetStatus(*(int*)((byte*)camera + 72), default(_FC_CAMERA_STATUS));
 		if (num != 0)
 		{
 			return (int)num;

@@ -4,14 +4,14 @@ using System.Runtime.CompilerServices;
 
 internal unsafe partial class Module1
 {
-    internal static unsafe void crr(FC_VISION.CNetworkCard* self)
+    internal static unsafe void NetworkCardClearPackets(FC_VISION.CNetworkCard* self)
     {
         // Drains the packet queue at offset 20 and deletes every queued packet. Each element is
-        // read before cso removes the last element.
-        while (!csl((std.jw*)((nint)self + 20)))
+        // read before PacketVectorPopBack removes the last element.
+        while (!PacketVectorEmpty((std.jw*)((nint)self + 20)))
         {
             FC_VISION._tagNetPacketInfo* _PNETPACKET = (FC_VISION._tagNetPacketInfo*)(*(int*)csm((std.jw*)((nint)self + 20)));
-            cso((std.jw*)((nint)self + 20));
+            PacketVectorPopBack((std.jw*)((nint)self + 20));
             if (_PNETPACKET != null)
             {
                 delete((void*)_PNETPACKET);
@@ -23,7 +23,7 @@ internal unsafe partial class Module1
     /// Follows ulIndex next links from the head, so index 0 returns the head. ulIndex must be less
     /// than the list length, because the walk does not stop at a null link.
     /// </summary>
-    internal static unsafe _PNETADAPT* crt(FC_VISION.CNetworkCard* self, uint ulIndex)
+    internal static unsafe _PNETADAPT* NetworkCardGetAdapter(FC_VISION.CNetworkCard* self, uint ulIndex)
     {
         _PNETADAPT* _PNETE = (_PNETADAPT*)(*(int*)self);
 
@@ -34,7 +34,7 @@ internal unsafe partial class Module1
         return _PNETE;
     }
 
-    internal static unsafe _PNETADAPT* cru(FC_VISION.CNetworkCard* self)
+    internal static unsafe _PNETADAPT* NetworkCardNewAdapter(FC_VISION.CNetworkCard* self)
     {
         // A node is 284 bytes with its next link at offset 280. Zeroing makes a new node end the
         // list.
@@ -44,7 +44,7 @@ internal unsafe partial class Module1
         return _ThisPtr2;
     }
 
-    internal static unsafe void crv(FC_VISION.CNetworkCard* self)
+    internal static unsafe void NetworkCardFreeAdapters(FC_VISION.CNetworkCard* self)
     {
         _PNETADAPT* _PNET = (_PNETADAPT*)0;
         _PNETADAPT* _PNETNEXT = (_PNETADAPT*)0;
@@ -65,7 +65,7 @@ internal unsafe partial class Module1
     /// Offsets 0, 2, 8 and 10 are 16-bit. Offsets 4, 12, 16, 20, 24 to 32, 36 to 48, 52 to 64 and
     /// 68 are 32-bit. Bytes from 72 on stay as copied.
     /// </summary>
-    internal static unsafe void cry(FC_VISION.CNetworkCard* self, _tagFC_RETURN_BROADCAST* fcSrc, _tagFC_RETURN_BROADCAST* fcDest)
+    internal static unsafe void BroadcastToNetworkOrder(FC_VISION.CNetworkCard* self, _tagFC_RETURN_BROADCAST* fcSrc, _tagFC_RETURN_BROADCAST* fcDest)
     {
         memcpy((void*)fcDest, (void*)fcSrc, 248);
 
@@ -90,7 +90,7 @@ internal unsafe partial class Module1
         *(int*)((nint)fcDest + 68) = (int)htonl((uint)(*(int*)((nint)fcSrc + 68)));
     }
 
-    internal static unsafe uint csa(FC_VISION.CNetworkCard* self)
+    internal static unsafe uint NetworkCardStopThread(FC_VISION.CNetworkCard* self)
     {
         // The handle at 8 is the receive thread and the one at 12 is its stop event. A zero thread
         // handle means nothing is running.
@@ -118,12 +118,12 @@ internal unsafe partial class Module1
     /// <summary>
     /// Thread entry point; pParam must be the CNetworkCard that owns the thread.
     /// </summary>
-    internal static unsafe uint csb(void* pParam)
+    internal static unsafe uint NetworkCardThreadProc(void* pParam)
     {
         uint result;
 
         FC_VISION.CNetworkCard* _ThisPtr = (FC_VISION.CNetworkCard*)pParam;
-        result = csc(_ThisPtr);
+        result = NetworkCardReceiveLoop(_ThisPtr);
         return result;
     }
 
@@ -132,7 +132,7 @@ internal unsafe partial class Module1
     /// Sleep(0). The loop ends when the event is signaled. COM is set up as a single-threaded
     /// apartment for this thread and released on exit.
     /// </summary>
-    internal static unsafe uint csc(FC_VISION.CNetworkCard* self)
+    internal static unsafe uint NetworkCardReceiveLoop(FC_VISION.CNetworkCard* self)
     {
         CoInitializeEx(0, 2);
 
@@ -146,86 +146,86 @@ internal unsafe partial class Module1
         return 0;
     }
 
-    internal static unsafe std.db* dks(std.db* self, std.db* _Right)
+    internal static unsafe std.db* StringMoveAssignOperator(std.db* self, std.db* _Right)
     {
         std.db* result = dkr(self, StringMove(_Right));
         return result;
     }
 
-    internal static unsafe std.jx* csj(std.jw* self, std.jx* result)
+    internal static unsafe std.jx* PacketVectorBegin(std.jw* self, std.jx* result)
     {
-        csz(result, (FC_VISION._tagNetPacketInfo**)(*(int*)self), (std._Container_base0*)self);
+        PacketIteratorInit(result, (FC_VISION._tagNetPacketInfo**)(*(int*)self), (std._Container_base0*)self);
         return result;
     }
 
-    internal static unsafe std.jx* csk(std.jw* self, std.jx* result)
+    internal static unsafe std.jx* PacketVectorEnd(std.jw* self, std.jx* result)
     {
-        csz(result, (FC_VISION._tagNetPacketInfo**)(*(int*)((nint)self + 4)), (std._Container_base0*)self);
+        PacketIteratorInit(result, (FC_VISION._tagNetPacketInfo**)(*(int*)((nint)self + 4)), (std._Container_base0*)self);
         return result;
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool csl(std.jw* self)
+    internal static unsafe bool PacketVectorEmpty(std.jw* self)
     {
         // Empty when the first and last pointers at 0 and 4 are equal; the pointer at 8 marks the
         // end of storage.
         return *(int*)self == *(int*)((nint)self + 4);
     }
 
-    internal static unsafe void csn(std.jw* self, FC_VISION._tagNetPacketInfo** _Val)
+    internal static unsafe void PacketVectorPushBack(std.jw* self, FC_VISION._tagNetPacketInfo** _Val)
     {
         // When _Val points into this vector's own storage, its index is taken first because
         // growing reallocates and would leave _Val dangling. The value is then read from the new
         // storage at that index.
-        if (css(self, ctt(_Val)))
+        if (PacketVectorInside(self, PacketAddressOf(_Val)))
         {
-            uint index = (uint)(((nint)ctt(_Val) - *(int*)self) >> 2);
+            uint index = (uint)(((nint)PacketAddressOf(_Val) - *(int*)self) >> 2);
 
             if (*(int*)((nint)self + 4) == *(int*)((nint)self + 8))
             {
-                cst(self, 1);
+                PacketVectorReserve(self, 1);
             }
 
-            csv(self, (FC_VISION._tagNetPacketInfo**)(*(int*)((nint)self + 4)), (FC_VISION._tagNetPacketInfo**)(*(int*)((nint)self + 4)));
-            ctu((std.jz*)((nint)self + 12), (FC_VISION._tagNetPacketInfo**)(*(int*)((nint)self + 4)), (FC_VISION._tagNetPacketInfo**)(*(int*)self + (int)(index * 4)));
+            PacketVectorOrphanRange(self, (FC_VISION._tagNetPacketInfo**)(*(int*)((nint)self + 4)), (FC_VISION._tagNetPacketInfo**)(*(int*)((nint)self + 4)));
+            PacketConstruct((std.jz*)((nint)self + 12), (FC_VISION._tagNetPacketInfo**)(*(int*)((nint)self + 4)), (FC_VISION._tagNetPacketInfo**)(*(int*)self + (int)(index * 4)));
             *(int*)((nint)self + 4) = *(int*)((nint)self + 4) + 4;
         }
         else
         {
             if (*(int*)((nint)self + 4) == *(int*)((nint)self + 8))
             {
-                cst(self, 1);
+                PacketVectorReserve(self, 1);
             }
 
-            csv(self, (FC_VISION._tagNetPacketInfo**)(*(int*)((nint)self + 4)), (FC_VISION._tagNetPacketInfo**)(*(int*)((nint)self + 4)));
-            ctv((std.jz*)((nint)self + 12), (FC_VISION._tagNetPacketInfo**)(*(int*)((nint)self + 4)), _Val);
+            PacketVectorOrphanRange(self, (FC_VISION._tagNetPacketInfo**)(*(int*)((nint)self + 4)), (FC_VISION._tagNetPacketInfo**)(*(int*)((nint)self + 4)));
+            PacketConstructConst((std.jz*)((nint)self + 12), (FC_VISION._tagNetPacketInfo**)(*(int*)((nint)self + 4)), _Val);
             *(int*)((nint)self + 4) = *(int*)((nint)self + 4) + 4;
         }
     }
 
-    internal static unsafe void cso(std.jw* self)
+    internal static unsafe void PacketVectorPopBack(std.jw* self)
     {
-        if (!csl(self))
+        if (!PacketVectorEmpty(self))
         {
             // Removes the last element; an empty vector is left unchanged.
-            ctw((std.jz*)((nint)self + 12), (FC_VISION._tagNetPacketInfo**)(*(int*)((nint)self + 4) - 4));
+            PacketDestroyValue((std.jz*)((nint)self + 12), (FC_VISION._tagNetPacketInfo**)(*(int*)((nint)self + 4) - 4));
             *(int*)((nint)self + 4) = *(int*)((nint)self + 4) - 4;
         }
     }
 
-    internal static unsafe FC_VISION._tagNetPacketInfo** csp(std.jx* self)
+    internal static unsafe FC_VISION._tagNetPacketInfo** PacketIteratorDeref(std.jx* self)
     {
-        FC_VISION._tagNetPacketInfo** result = ctb((std.jy*)self);
+        FC_VISION._tagNetPacketInfo** result = PacketConstIteratorDeref((std.jy*)self);
         return result;
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool csr(std.jy* self, std.jy* _Right)
+    internal static unsafe bool PacketConstIteratorNotEqual(std.jy* self, std.jy* _Right)
     {
-        return !ctc(self, _Right);
+        return !PacketConstIteratorEqual(self, _Right);
     }
 
-    internal static unsafe uint csf(std.db* self, sbyte* _Ptr, uint _Off, uint _Count)
+    internal static unsafe uint StringFind(std.db* self, sbyte* _Ptr, uint _Off, uint _Count)
     {
         uint _Pos;
         sbyte* _Cp;
@@ -255,9 +255,9 @@ internal unsafe partial class Module1
                     // memchr finds the next candidate by the pattern's first byte and memcmp
                     // checks the whole pattern there. On a mismatch the search resumes one byte
                     // past the candidate, with _Pos reduced by the bytes skipped.
-                    while ((_Cp = cum(_Start, _Pos, _Ptr)) != null)
+                    while ((_Cp = CharFind(_Start, _Pos, _Ptr)) != null)
                     {
-                        if (cul(_Cp, _Ptr, _Count) == 0)
+                        if (CharCompare(_Cp, _Ptr, _Count) == 0)
                         {
                             _Qpos = (uint)(int)((nint)_Cp - (nint)dkt(self));
                             break;
@@ -272,19 +272,19 @@ internal unsafe partial class Module1
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool css(std.jw* self, FC_VISION._tagNetPacketInfo** _Ptr)
+    internal static unsafe bool PacketVectorInside(std.jw* self, FC_VISION._tagNetPacketInfo** _Ptr)
     {
         // True only for addresses in [first, last), the live elements.
         return !((nuint)(nint)_Ptr >= (uint)(*(int*)((nint)self + 4))) && !((uint)(*(int*)self) > (nuint)(nint)_Ptr);
     }
 
-    internal static unsafe void cst(std.jw* self, uint _Count)
+    internal static unsafe void PacketVectorReserve(std.jw* self, uint _Count)
     {
-        uint size = ctf(self);
+        uint size = PacketVectorSize(self);
 
         // When adding _Count would pass the maximum element count, ctj is called instead of
         // growing.
-        if (ctg(self) - _Count < size)
+        if (PacketVectorMaxSize(self) - _Count < size)
         {
             ctj(self);
         }
@@ -292,9 +292,9 @@ internal unsafe partial class Module1
         {
             size += _Count;
 
-            if (size > cte(self))
+            if (size > PacketVectorCapacity(self))
             {
-                ctd(self, cti(self, size));
+                ctd(self, PacketVectorGrowTo(self, size));
             }
         }
     }
@@ -302,13 +302,13 @@ internal unsafe partial class Module1
     /// <summary>
     /// Frees the storage and zeroes first, last and end, so the vector reads as empty afterwards.
     /// </summary>
-    internal static unsafe void csu(std.jw* self)
+    internal static unsafe void PacketVectorTidy(std.jw* self)
     {
         if (*(int*)self != 0)
         {
             dim((std._Container_base0*)self);
-            cth(self, (FC_VISION._tagNetPacketInfo**)(*(int*)self), (FC_VISION._tagNetPacketInfo**)(*(int*)((nint)self + 4)));
-            ctk((std.jz*)((nint)self + 12), (FC_VISION._tagNetPacketInfo**)(*(int*)self), (uint)((*(int*)((nint)self + 8) - *(int*)self) >> 2));
+            PacketVectorDestroyRange(self, (FC_VISION._tagNetPacketInfo**)(*(int*)self), (FC_VISION._tagNetPacketInfo**)(*(int*)((nint)self + 4)));
+            PacketAllocatorDeallocate((std.jz*)((nint)self + 12), (FC_VISION._tagNetPacketInfo**)(*(int*)self), (uint)((*(int*)((nint)self + 8) - *(int*)self) >> 2));
         }
 
         *(int*)self = 0;
@@ -316,92 +316,92 @@ internal unsafe partial class Module1
         *(int*)((nint)self + 8) = 0;
     }
 
-    internal static unsafe void csv(std.jw* self, FC_VISION._tagNetPacketInfo** first, FC_VISION._tagNetPacketInfo** last)
+    internal static unsafe void PacketVectorOrphanRange(std.jw* self, FC_VISION._tagNetPacketInfo** first, FC_VISION._tagNetPacketInfo** last)
     {
     }
 
-    internal static unsafe std.kc* csw(std.kc* self, std.jz* _Al)
+    internal static unsafe std.kc* PacketVectorValInit(std.kc* self, std.jz* _Al)
     {
-        csy((std.jz*)((nint)self + 12), _Al);
+        PacketAllocatorInit((std.jz*)((nint)self + 12), _Al);
         *(int*)self = 0;
         *(int*)((nint)self + 4) = 0;
         *(int*)((nint)self + 8) = 0;
         return self;
     }
 
-    internal static unsafe void csx(std.kc* self)
+    internal static unsafe void PacketVectorValDestroy(std.kc* self)
     {
     }
 
-    internal static unsafe std.jz* csy(std.jz* self)
+    internal static unsafe std.jz* PacketAllocatorInit(std.jz* self)
     {
         return self;
     }
 
     [SpecialName]
-    internal static unsafe std.jz* csy(std.jz* self, std.jz* _Right)
+    internal static unsafe std.jz* PacketAllocatorInit(std.jz* self, std.jz* _Right)
     {
         return self;
     }
 
-    internal static unsafe std.jx* csz(std.jx* self, FC_VISION._tagNetPacketInfo** _Parg, std._Container_base0* _Pvector)
+    internal static unsafe std.jx* PacketIteratorInit(std.jx* self, FC_VISION._tagNetPacketInfo** _Parg, std._Container_base0* _Pvector)
     {
-        ctm((std.jy*)self, _Parg, _Pvector);
+        PacketConstIteratorInit((std.jy*)self, _Parg, _Pvector);
         return self;
     }
 
-    internal static unsafe std.jx* csq(std.jx* self)
+    internal static unsafe std.jx* PacketIteratorIncrement(std.jx* self)
     {
-        ctn((std.jy*)self);
+        PacketConstIteratorIncrement((std.jy*)self);
         return self;
     }
 
-    internal static unsafe FC_VISION._tagNetPacketInfo** ctb(std.jy* self)
+    internal static unsafe FC_VISION._tagNetPacketInfo** PacketConstIteratorDeref(std.jy* self)
     {
         FC_VISION._tagNetPacketInfo** result = (FC_VISION._tagNetPacketInfo**)(*(int*)self);
         return result;
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool ctc(std.jy* self, std.jy* _Right)
+    internal static unsafe bool PacketConstIteratorEqual(std.jy* self, std.jy* _Right)
     {
-        cto(self, _Right);
+        PacketConstIteratorCompat(self, _Right);
 
         return *(int*)self == *(int*)_Right;
     }
 
-    internal static unsafe uint cte(std.jw* self)
+    internal static unsafe uint PacketVectorCapacity(std.jw* self)
     {
         // Capacity and size are byte differences divided by 4, the pointer size here.
         uint result = (uint)((*(int*)((nint)self + 8) - *(int*)self) >> 2);
         return result;
     }
 
-    internal static unsafe uint ctf(std.jw* self)
+    internal static unsafe uint PacketVectorSize(std.jw* self)
     {
         uint result = (uint)((*(int*)((nint)self + 4) - *(int*)self) >> 2);
         return result;
     }
 
-    internal static unsafe uint ctg(std.jw* self)
+    internal static unsafe uint PacketVectorMaxSize(std.jw* self)
     {
-        uint result = ctq((std.jz*)((nint)self + 12));
+        uint result = PacketAllocatorMaxSize((std.jz*)((nint)self + 12));
         return result;
     }
 
-    internal static unsafe void cth(std.jw* self, FC_VISION._tagNetPacketInfo** _First, FC_VISION._tagNetPacketInfo** _Last)
+    internal static unsafe void PacketVectorDestroyRange(std.jw* self, FC_VISION._tagNetPacketInfo** _First, FC_VISION._tagNetPacketInfo** _Last)
     {
-        cty(_First, _Last, (std.jz*)((nint)self + 12));
+        PacketDestroyRange(_First, _Last, (std.jz*)((nint)self + 12));
     }
 
-    internal static unsafe uint cti(std.jw* self, uint _Count)
+    internal static unsafe uint PacketVectorGrowTo(std.jw* self, uint _Count)
     {
-        uint capacity = cte(self);
+        uint capacity = PacketVectorCapacity(self);
         int grown;
 
         // Grows by half the current capacity, e.g. 8 to 12. When that would pass the maximum
         // count, grown is 0 and _Count is used instead, so the result is never below _Count.
-        if (ctg(self) - capacity / 2 < capacity)
+        if (PacketVectorMaxSize(self) - capacity / 2 < capacity)
         {
             grown = 0;
         }
@@ -418,41 +418,41 @@ internal unsafe partial class Module1
         return capacity;
     }
 
-    internal static unsafe void ctk(std.jz* self, FC_VISION._tagNetPacketInfo** _Ptr, uint count)
+    internal static unsafe void PacketAllocatorDeallocate(std.jz* self, FC_VISION._tagNetPacketInfo** _Ptr, uint count)
     {
         delete((void*)_Ptr);
     }
 
-    internal static unsafe std.jx* ctl(std.jx* self, int _Off)
+    internal static unsafe std.jx* PacketIteratorSubtract(std.jx* self, int _Off)
     {
-        std.jx* result = ctr(self, -_Off);
+        std.jx* result = PacketIteratorAdd(self, -_Off);
         return result;
     }
 
-    internal static unsafe std.jy* ctm(std.jy* self, FC_VISION._tagNetPacketInfo** _Parg, std._Container_base0* _Pvector)
+    internal static unsafe std.jy* PacketConstIteratorInit(std.jy* self, FC_VISION._tagNetPacketInfo** _Parg, std._Container_base0* _Pvector)
     {
         *(int*)self = (int)_Parg;
         IteratorAdopt((std._Iterator_base0*)self, (void*)_Pvector);
         return self;
     }
 
-    internal static unsafe std.jy* ctn(std.jy* self)
+    internal static unsafe std.jy* PacketConstIteratorIncrement(std.jy* self)
     {
         *(int*)self = *(int*)self + 4;
         return self;
     }
 
-    internal static unsafe void cto(std.jy* self, std.jy* other)
+    internal static unsafe void PacketConstIteratorCompat(std.jy* self, std.jy* other)
     {
     }
 
-    internal static unsafe FC_VISION._tagNetPacketInfo** ctp(std.jz* self, uint _Count)
+    internal static unsafe FC_VISION._tagNetPacketInfo** PacketAllocatorAllocate(std.jz* self, uint _Count)
     {
         FC_VISION._tagNetPacketInfo** result = ctz(_Count, 0);
         return result;
     }
 
-    internal static unsafe uint ctq(std.jz* self)
+    internal static unsafe uint PacketAllocatorMaxSize(std.jz* self)
     {
         // 1073741823 is 2^30 - 1 four-byte elements, so the byte size of the storage still fits a
         // 32-bit value.
@@ -471,100 +471,100 @@ internal unsafe partial class Module1
         return result;
     }
 
-    internal static unsafe std.jx* ctr(std.jx* self, int _Off)
+    internal static unsafe std.jx* PacketIteratorAdd(std.jx* self, int _Off)
     {
-        cts((std.jy*)self, _Off);
+        PacketConstIteratorAdd((std.jy*)self, _Off);
         return self;
     }
 
-    internal static unsafe std.jy* cts(std.jy* self, int _Off)
+    internal static unsafe std.jy* PacketConstIteratorAdd(std.jy* self, int _Off)
     {
         *(int*)self = *(int*)self + _Off * 4;
         return self;
     }
 
-    internal static unsafe FC_VISION._tagNetPacketInfo** ctt(FC_VISION._tagNetPacketInfo** _Val)
+    internal static unsafe FC_VISION._tagNetPacketInfo** PacketAddressOf(FC_VISION._tagNetPacketInfo** _Val)
     {
         FC_VISION._tagNetPacketInfo** result = _Val;
         return result;
     }
 
-    internal static unsafe void ctu(std.jz* _Alval, FC_VISION._tagNetPacketInfo** _Pdest, FC_VISION._tagNetPacketInfo** _Src)
+    internal static unsafe void PacketConstruct(std.jz* _Alval, FC_VISION._tagNetPacketInfo** _Pdest, FC_VISION._tagNetPacketInfo** _Src)
     {
-        cud(_Alval, _Pdest, cuc(_Src));
+        cud(_Alval, _Pdest, PacketForward(_Src));
     }
 
-    internal static unsafe void ctv(std.jz* _Alval, FC_VISION._tagNetPacketInfo** _Pdest, FC_VISION._tagNetPacketInfo** _Src)
+    internal static unsafe void PacketConstructConst(std.jz* _Alval, FC_VISION._tagNetPacketInfo** _Pdest, FC_VISION._tagNetPacketInfo** _Src)
     {
-        cua(_Alval, _Pdest, cue(_Src));
+        PacketAllocatorConstruct(_Alval, _Pdest, PacketForwardConst(_Src));
     }
 
-    internal static unsafe void ctw(std.jz* _Alval, FC_VISION._tagNetPacketInfo** _Pdest)
+    internal static unsafe void PacketDestroyValue(std.jz* _Alval, FC_VISION._tagNetPacketInfo** _Pdest)
     {
-        cub(_Alval, _Pdest);
+        PacketAllocatorDestroy(_Alval, _Pdest);
     }
 
-    internal static unsafe FC_VISION._tagNetPacketInfo** ctx(std.jw* self, FC_VISION._tagNetPacketInfo** _First, FC_VISION._tagNetPacketInfo** _Last, FC_VISION._tagNetPacketInfo** _Ptr)
+    internal static unsafe FC_VISION._tagNetPacketInfo** PacketVectorUninitCopy(std.jw* self, FC_VISION._tagNetPacketInfo** _First, FC_VISION._tagNetPacketInfo** _Last, FC_VISION._tagNetPacketInfo** _Ptr)
     {
-        FC_VISION._tagNetPacketInfo** result = cuf(_First, _Last, _Ptr, (std.jz*)((nint)self + 12));
+        FC_VISION._tagNetPacketInfo** result = PacketUninitializedCopy(_First, _Last, _Ptr, (std.jz*)((nint)self + 12));
         return result;
     }
 
-    internal static unsafe void cty(FC_VISION._tagNetPacketInfo** _First, FC_VISION._tagNetPacketInfo** _Last, std.jz* _Al)
+    internal static unsafe void PacketDestroyRange(FC_VISION._tagNetPacketInfo** _First, FC_VISION._tagNetPacketInfo** _Last, std.jz* _Al)
     {
-        std._Scalar_ptr_iterator_tag _Ucat = cug(_First, _Last);
-        cty(_First, _Last, _Al, _Ucat);
+        std._Scalar_ptr_iterator_tag _Ucat = PacketPtrCategory(_First, _Last);
+        PacketDestroyRange(_First, _Last, _Al, _Ucat);
     }
 
-    internal static unsafe void cua(std.jz* self, FC_VISION._tagNetPacketInfo** _Ptr, FC_VISION._tagNetPacketInfo** _Val)
+    internal static unsafe void PacketAllocatorConstruct(std.jz* self, FC_VISION._tagNetPacketInfo** _Ptr, FC_VISION._tagNetPacketInfo** _Val)
     {
         cuh(_Ptr, _Val);
     }
 
-    internal static unsafe void cub(std.jz* self, FC_VISION._tagNetPacketInfo** _Ptr)
+    internal static unsafe void PacketAllocatorDestroy(std.jz* self, FC_VISION._tagNetPacketInfo** _Ptr)
     {
-        cui(_Ptr);
+        PacketDestroyElement(_Ptr);
     }
 
-    internal static unsafe FC_VISION._tagNetPacketInfo** cuc(FC_VISION._tagNetPacketInfo** _Arg)
-    {
-        FC_VISION._tagNetPacketInfo** result = _Arg;
-        return result;
-    }
-
-    internal static unsafe FC_VISION._tagNetPacketInfo** cue(FC_VISION._tagNetPacketInfo** _Arg)
+    internal static unsafe FC_VISION._tagNetPacketInfo** PacketForward(FC_VISION._tagNetPacketInfo** _Arg)
     {
         FC_VISION._tagNetPacketInfo** result = _Arg;
         return result;
     }
 
-    internal static unsafe FC_VISION._tagNetPacketInfo** cuf(FC_VISION._tagNetPacketInfo** _First, FC_VISION._tagNetPacketInfo** _Last, FC_VISION._tagNetPacketInfo** _Dest, std.jz* _Al)
+    internal static unsafe FC_VISION._tagNetPacketInfo** PacketForwardConst(FC_VISION._tagNetPacketInfo** _Arg)
     {
-        std._Scalar_ptr_iterator_tag _Ucat = cug(_First, _Dest);
-        FC_VISION._tagNetPacketInfo** result = cuk(_First, _Last, _Dest, _Al, cuj(_First), _Ucat);
+        FC_VISION._tagNetPacketInfo** result = _Arg;
         return result;
     }
 
-    internal static unsafe std._Scalar_ptr_iterator_tag cug(FC_VISION._tagNetPacketInfo** _First, FC_VISION._tagNetPacketInfo** _Dest)
+    internal static unsafe FC_VISION._tagNetPacketInfo** PacketUninitializedCopy(FC_VISION._tagNetPacketInfo** _First, FC_VISION._tagNetPacketInfo** _Last, FC_VISION._tagNetPacketInfo** _Dest, std.jz* _Al)
+    {
+        std._Scalar_ptr_iterator_tag _Ucat = PacketPtrCategory(_First, _Dest);
+        FC_VISION._tagNetPacketInfo** result = PacketUninitCopy(_First, _Last, _Dest, _Al, PacketValType(_First), _Ucat);
+        return result;
+    }
+
+    internal static unsafe std._Scalar_ptr_iterator_tag PacketPtrCategory(FC_VISION._tagNetPacketInfo** _First, FC_VISION._tagNetPacketInfo** _Dest)
     {
         return default(std._Scalar_ptr_iterator_tag);
     }
 
-    internal static unsafe void cty(FC_VISION._tagNetPacketInfo** _First, FC_VISION._tagNetPacketInfo** _Last, std.jz* _Al, std._Scalar_ptr_iterator_tag tag)
+    internal static unsafe void PacketDestroyRange(FC_VISION._tagNetPacketInfo** _First, FC_VISION._tagNetPacketInfo** _Last, std.jz* _Al, std._Scalar_ptr_iterator_tag tag)
     {
     }
 
-    internal static unsafe void cui(FC_VISION._tagNetPacketInfo** _Ptr)
+    internal static unsafe void PacketDestroyElement(FC_VISION._tagNetPacketInfo** _Ptr)
     {
     }
 
-    internal static unsafe FC_VISION._tagNetPacketInfo** cuj(FC_VISION._tagNetPacketInfo** first)
+    internal static unsafe FC_VISION._tagNetPacketInfo** PacketValType(FC_VISION._tagNetPacketInfo** first)
     {
         FC_VISION._tagNetPacketInfo** _Pnext = (FC_VISION._tagNetPacketInfo**)0;
         return _Pnext;
     }
 
-    internal static unsafe FC_VISION._tagNetPacketInfo** cuk(FC_VISION._tagNetPacketInfo** _First, FC_VISION._tagNetPacketInfo** _Last, FC_VISION._tagNetPacketInfo** _Dest, std.jz* allocator, FC_VISION._tagNetPacketInfo** category, std._Scalar_ptr_iterator_tag tag)
+    internal static unsafe FC_VISION._tagNetPacketInfo** PacketUninitCopy(FC_VISION._tagNetPacketInfo** _First, FC_VISION._tagNetPacketInfo** _Last, FC_VISION._tagNetPacketInfo** _Dest, std.jz* allocator, FC_VISION._tagNetPacketInfo** category, std._Scalar_ptr_iterator_tag tag)
     {
         uint count = (uint)(int)(((nint)_Last - (nint)_First) >> 2);
         // memmove rather than memcpy because the ranges may overlap. The result is the end of the
@@ -574,20 +574,20 @@ internal unsafe partial class Module1
         return result;
     }
 
-    internal static unsafe int cul(sbyte* _First1, sbyte* _First2, uint _Count)
+    internal static unsafe int CharCompare(sbyte* _First1, sbyte* _First2, uint _Count)
     {
         int result = memcmp((void*)_First1, (void*)_First2, _Count);
         return result;
     }
 
-    internal static unsafe sbyte* cum(sbyte* _First, uint _Count, sbyte* _Ch)
+    internal static unsafe sbyte* CharFind(sbyte* _First, uint _Count, sbyte* _Ch)
     {
         sbyte* result = (sbyte*)memchr((void*)_First, *_Ch, _Count);
         return result;
     }
 
     [return: MarshalAs(UnmanagedType.U1)]
-    internal static unsafe bool cun(std.db* self, sbyte* _Ptr)
+    internal static unsafe bool StringInside(std.db* self, sbyte* _Ptr)
     {
         bool result;
 
@@ -602,7 +602,7 @@ internal unsafe partial class Module1
         return result;
     }
 
-    internal static unsafe uint cuo(sbyte* _First)
+    internal static unsafe uint CharLength(sbyte* _First)
     {
         uint result = strlen(_First);
         return result;
@@ -610,25 +610,25 @@ internal unsafe partial class Module1
 
     internal static unsafe std.db* StringAssign(std.db* self, sbyte* _Ptr)
     {
-        std.db* result = StringAssign(self, _Ptr, cuo(_Ptr));
+        std.db* result = StringAssign(self, _Ptr, CharLength(_Ptr));
         return result;
     }
 
-    internal static unsafe sbyte* cup(std.db* self)
+    internal static unsafe sbyte* StringCStr(std.db* self)
     {
         sbyte* result = dkt(self);
         return result;
     }
 
     [SpecialName]
-    internal static unsafe std._Exception_ptr* cuq(std._Exception_ptr* self, std._Exception_ptr* _Rhs)
+    internal static unsafe std._Exception_ptr* ExceptionPtrInit(std._Exception_ptr* self, std._Exception_ptr* _Rhs)
     {
         __ExceptionPtrCopy((void*)self, (void*)_Rhs);
         return self;
     }
 
     [SpecialName]
-    internal static unsafe std._Iterator_base12* cur(std._Iterator_base12* self, std._Iterator_base12* _Right)
+    internal static unsafe std._Iterator_base12* IteratorBase12Copy(std._Iterator_base12* self, std._Iterator_base12* _Right)
     {
         *(int*)self = 0;
         *(int*)((nint)self + 4) = 0;
@@ -636,7 +636,7 @@ internal unsafe partial class Module1
         return self;
     }
 
-    internal static unsafe void cut(std._Iterator_base12* self, std._Container_base12* _Parent)
+    internal static unsafe void IteratorBase12Adopt(std._Iterator_base12* self, std._Container_base12* _Parent)
     {
         if (_Parent != null)
         {
@@ -656,7 +656,7 @@ internal unsafe partial class Module1
     /// <summary>
     /// Starts with no thread handle, no info, state 1 and no pooled buffers.
     /// </summary>
-    internal static unsafe FC_VISION.CUserThread* cuv(FC_VISION.CUserThread* self)
+    internal static unsafe FC_VISION.CUserThread* UserThreadInit(FC_VISION.CUserThread* self)
     {
         *(int*)((nint)self + 4) = 0;
         *(int*)((nint)self + 8) = 1;
@@ -667,12 +667,12 @@ internal unsafe partial class Module1
         return self;
     }
 
-    internal static unsafe void cuw(FC_VISION.CUserThread* self)
+    internal static unsafe void UserThreadDestroy(FC_VISION.CUserThread* self)
     {
-        cvb(self);
+        UserThreadStop(self);
     }
 
-    internal static unsafe uint cuz(FC_VISION.CUserThread* self)
+    internal static unsafe uint UserThreadPause(FC_VISION.CUserThread* self)
     {
         uint result;
 
@@ -696,7 +696,7 @@ internal unsafe partial class Module1
         return result;
     }
 
-    internal static unsafe uint cva(FC_VISION.CUserThread* self, FC_VISION._FC_THREAD_INFO* threadInfo)
+    internal static unsafe uint UserThreadStart(FC_VISION.CUserThread* self, FC_VISION._FC_THREAD_INFO* threadInfo)
     {
         uint result;
 
@@ -709,21 +709,21 @@ internal unsafe partial class Module1
         else
         {
             *(int*)self = (int)threadInfo;
-            cvd(self, (FC_VISION._FC_CAMERA_STATUS)0);
+            UserThreadSetStatus(self, (FC_VISION._FC_CAMERA_STATUS)0);
             result = 0;
         }
 
         return result;
     }
 
-    internal static unsafe uint cvb(FC_VISION.CUserThread* self)
+    internal static unsafe uint UserThreadStop(FC_VISION.CUserThread* self)
     {
         if (0 != *(int*)((nint)self + 4))
         {
             cuy(self);
         }
 
-        cvf(self);
+        UserThreadFreeBuffers(self);
         return 0;
     }
 
@@ -731,7 +731,7 @@ internal unsafe partial class Module1
     /// Only statuses 0, 1 and 2 are handled; any other value returns an error code and changes
     /// nothing.
     /// </summary>
-    internal static unsafe uint cvd(FC_VISION.CUserThread* self, FC_VISION._FC_CAMERA_STATUS CameraStatus)
+    internal static unsafe uint UserThreadSetStatus(FC_VISION.CUserThread* self, FC_VISION._FC_CAMERA_STATUS CameraStatus)
     {
         uint result = 0;
         int status = (int)CameraStatus;
@@ -746,7 +746,7 @@ internal unsafe partial class Module1
         }
         else if (status == 2)
         {
-            result = cuz(self);
+            result = UserThreadPause(self);
         }
         else
         {
@@ -756,7 +756,7 @@ internal unsafe partial class Module1
         return result;
     }
 
-    internal static unsafe void cvf(FC_VISION.CUserThread* self)
+    internal static unsafe void UserThreadFreeBuffers(FC_VISION.CUserThread* self)
     {
         // The flag at 276 guards the buffer lists, and clearing it makes repeated calls no-ops.
         if (*(byte*)((nint)self + 276) == 0)
@@ -777,9 +777,9 @@ internal unsafe partial class Module1
     /// Pauses the thread, then sizes eight 16-byte buffer entries at offsets 148 to 275 to ulSize
     /// each. Each entry is queued on the first list before the thread resumes.
     /// </summary>
-    internal static unsafe uint cvg(FC_VISION.CUserThread* self, uint ulSize, FC_VISION._BUFFER_INFO* pInfo)
+    internal static unsafe uint UserThreadAllocBuffers(FC_VISION.CUserThread* self, uint ulSize, FC_VISION._BUFFER_INFO* pInfo)
     {
-        cvd(self, (FC_VISION._FC_CAMERA_STATUS)2);
+        UserThreadSetStatus(self, (FC_VISION._FC_CAMERA_STATUS)2);
         *(int*)((nint)self + 144) = (int)pInfo;
 
         cve(self);
@@ -793,7 +793,7 @@ internal unsafe partial class Module1
             // the function returns without resuming the thread.
             if (0 == (nint)data)
             {
-                cvf(self);
+                UserThreadFreeBuffers(self);
                 return 3221282832;
             }
 
@@ -803,7 +803,7 @@ internal unsafe partial class Module1
             ListPush((FC_VISION._FC_LIST*)((nint)self + 12), (_LIST_ENTRY*)((nint)self + 148 + i * 16));
         }
 
-        cvd(self, (FC_VISION._FC_CAMERA_STATUS)0);
+        UserThreadSetStatus(self, (FC_VISION._FC_CAMERA_STATUS)0);
         return 0;
     }
 
@@ -811,7 +811,7 @@ internal unsafe partial class Module1
     /// List callback that frees one buffer: its state becomes 3, its data at offset 12 is freed and
     /// the 16-byte entry is cleared. A null entry is ignored.
     /// </summary>
-    internal static unsafe void cvk(_LIST_ENTRY* pList, void* pParam)
+    internal static unsafe void FreeBufferEntry(_LIST_ENTRY* pList, void* pParam)
     {
         if (0 == (nint)pList)
         {
@@ -828,7 +828,7 @@ internal unsafe partial class Module1
         memset((void*)_tagFCBUFFER, 0, 16);
     }
 
-    internal static unsafe tm* cvl(long* _Time)
+    internal static unsafe tm* GmTime(long* _Time)
     {
         tm* result = _gmtime64(_Time);
         return result;
@@ -956,7 +956,7 @@ internal unsafe partial class Module1
     /// Uses the system ANSI code page, and a length of -1 includes the terminator. The buffer is
     /// cleared first, so a failed conversion leaves an empty string.
     /// </summary>
-    internal static unsafe int cvm(char* name, sbyte* buf, int nBufSize)
+    internal static unsafe int WideToAnsiBuffer(char* name, sbyte* buf, int nBufSize)
     {
         memset((void*)buf, 0, (uint)nBufSize);
         int result = WideCharToMultiByte(0, 0, name, -1, buf, nBufSize, 0, 0);
@@ -966,7 +966,7 @@ internal unsafe partial class Module1
     /// <summary>
     /// nBufSize counts wide characters, so twice as many bytes are cleared.
     /// </summary>
-    internal static unsafe int cvn(sbyte* name, char* buf, int nBufSize)
+    internal static unsafe int AnsiToWideBuffer(sbyte* name, char* buf, int nBufSize)
     {
         memset((void*)buf, 0, (uint)(nBufSize * 2));
         int result = MultiByteToWideChar(0, 0, name, -1, buf, nBufSize);
