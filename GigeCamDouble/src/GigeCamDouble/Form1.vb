@@ -262,15 +262,15 @@ Public Class Form1
     '初始化一的一些的参数
     Private Sub InitOneCameraParam()
         Dim pnData(0) As Integer
-        Dim pnPolarity(0) As Integer
         Dim pnDelay(0) As Integer
+        Dim pnDuration(0) As Integer
 
         pnData(0) = 1
-        pnPolarity(0) = 1
         pnDelay(0) = 1
-        CameraOne.FT_GetStrobe(pnData, pnPolarity, pnDelay)
+        pnDuration(0) = 1
+        CameraOne.FT_GetStrobe(pnData, pnDelay, pnDuration)
         ' The strobe delay is the second value, the same slot SetStrobeFunction writes.
-        TextStrobeOne.Text = pnPolarity(0).ToString()
+        TextStrobeOne.Text = pnDelay(0).ToString()
 
         ' One array is reused for each read, and every Get overwrites element 0.
         CameraOne.FT_GetShutter(pnData)
@@ -282,12 +282,12 @@ Public Class Form1
         CameraOne.FT_GetDigitalShift(pnData)
         TextDigitalOne.Text = pnData(0).ToString()
 
-        CameraOne.FT_GetTrigger(pnData, pnPolarity, pnDelay)
+        CameraOne.FT_GetTrigger(pnData, pnDelay, pnDuration)
         ' Only the trigger type is cleared. 0 means off and 1 means on in SetTriggerFunction, and
         ' mode and value are sent back as read.
         pnData(0) = 0
 
-        CameraOne.FT_SetTrigger(pnData(0), pnPolarity(0), pnDelay(0))
+        CameraOne.FT_SetTrigger(pnData(0), pnDelay(0), pnDuration(0))
         bOneTrigger = False
         bOneStrobe = False
 
@@ -301,14 +301,14 @@ Public Class Form1
     '初始化二的一些的参数
     Private Sub InitTwoCameraParam()
         Dim pnData(0) As Integer
-        Dim pnPolarity(0) As Integer
         Dim pnDelay(0) As Integer
+        Dim pnDuration(0) As Integer
 
         pnData(0) = 1
-        pnPolarity(0) = 1
         pnDelay(0) = 1
-        CameraTwo.FT_GetStrobe(pnData, pnPolarity, pnDelay)
-        TextStrobeTwo.Text = pnPolarity(0).ToString()
+        pnDuration(0) = 1
+        CameraTwo.FT_GetStrobe(pnData, pnDelay, pnDuration)
+        TextStrobeTwo.Text = pnDelay(0).ToString()
 
 
         CameraTwo.FT_GetShutter(pnData)
@@ -320,9 +320,9 @@ Public Class Form1
         CameraTwo.FT_GetDigitalShift(pnData)
         TextDigitalTwo.Text = pnData(0).ToString()
 
-        CameraTwo.FT_GetTrigger(pnData, pnPolarity, pnDelay)
+        CameraTwo.FT_GetTrigger(pnData, pnDelay, pnDuration)
         pnData(0) = 0
-        CameraTwo.FT_SetTrigger(pnData(0), pnPolarity(0), pnDelay(0))
+        CameraTwo.FT_SetTrigger(pnData(0), pnDelay(0), pnDuration(0))
         bTwoTrigger = False
 
         bTwoStrobe = False

@@ -116,12 +116,12 @@ Public Class Form1
 
     Public Sub InitParamters()
         Dim pnData As Int32() = {1}
-        Dim pnPolarity As Int32() = {1}
         Dim pnDelay As Int32() = {1}
+        Dim pnDuration As Int32() = {1}
         ' One-element arrays receive the values the library writes back; pnData is reused for each
         ' getter, so each value goes to its box before the next call.
-        FTIRCamera.FT_GetStrobe(pnData, pnPolarity, pnDelay)
-        TBStrobe.Text = pnPolarity(0).ToString()
+        FTIRCamera.FT_GetStrobe(pnData, pnDelay, pnDuration)
+        TBStrobe.Text = pnDelay(0).ToString()
 
         FTIRCamera.FT_GetShutter(pnData)
         TBShutter.Text = pnData(0).ToString()
@@ -132,11 +132,11 @@ Public Class Form1
         FTIRCamera.FT_GetDigitalShift(pnData)
         TBDigital.Text = pnData(0).ToString()
 
-        ' Sets trigger mode 0, the value SetTriggerFunction uses for off, keeping the polarity and
-        ' delay read from the camera; this matches bTrigger starting False.
-        FTIRCamera.FT_GetTrigger(pnData, pnPolarity, pnDelay)
+        ' Sets trigger mode 0, the value SetTriggerFunction uses for off, keeping the other two
+        ' values read from the camera; this matches bTrigger starting False.
+        FTIRCamera.FT_GetTrigger(pnData, pnDelay, pnDuration)
         pnData(0) = 0
-        FTIRCamera.FT_SetTrigger(pnData(0), pnPolarity(0), pnDelay(0))
+        FTIRCamera.FT_SetTrigger(pnData(0), pnDelay(0), pnDuration(0))
     End Sub
 
 
@@ -299,18 +299,17 @@ Public Class Form1
 
     Private Sub SetStrobeFunction(ByVal bPresent As Boolean, ByVal i As Int32)
         Dim pnStrobePresent As Int32() = {1}
-        Dim pnStrobePolarity As Int32() = {1}
         Dim pnStrobeDelay As Int32() = {1}
-        FTIRCamera.FT_GetStrobe(pnStrobePresent, pnStrobePolarity, pnStrobeDelay)
+        Dim pnStrobeDuration As Int32() = {1}
+        FTIRCamera.FT_GetStrobe(pnStrobePresent, pnStrobeDelay, pnStrobeDuration)
 
         pnStrobePresent(0) = If(bPresent, 1, 0)
-        pnStrobePolarity(0) = i
         pnStrobeDelay(0) = i
-        If 0 <> FTIRCamera.FT_SetStrobe(pnStrobePresent(0), pnStrobePolarity(0), pnStrobeDelay(0)) Then
-            ' On failure the box is refilled with the polarity the camera reports after the failed
-            ' set.
-            FTIRCamera.FT_GetStrobe(pnStrobePresent, pnStrobePolarity, pnStrobeDelay)
-            TBStrobe.Text = pnStrobePolarity(0).ToString()
+        pnStrobeDuration(0) = i
+        If 0 <> FTIRCamera.FT_SetStrobe(pnStrobePresent(0), pnStrobeDelay(0), pnStrobeDuration(0)) Then
+            ' On failure the box is refilled with the delay the camera reports after the failed set.
+            FTIRCamera.FT_GetStrobe(pnStrobePresent, pnStrobeDelay, pnStrobeDuration)
+            TBStrobe.Text = pnStrobeDelay(0).ToString()
             MessageBox.Show("设置外触发参数失败")
             Return
         End If
@@ -318,19 +317,19 @@ Public Class Form1
 
     Private Sub SetTriggerFunction(ByVal bPresent As Boolean)
         Dim pnMode As Int32() = {1}
-        Dim pnPolarity As Int32() = {1}
+        Dim pnSource As Int32() = {1}
         Dim pnDelay As Int32() = {1}
-        FTIRCamera.FT_GetTrigger(pnMode, pnPolarity, pnDelay)
+        FTIRCamera.FT_GetTrigger(pnMode, pnSource, pnDelay)
         If bPresent Then
             pnMode(0) = 1
         Else
             pnMode(0) = 0
         End If
 
-        ' Only the mode depends on bPresent; polarity is forced to 0 and the delay read from the
+        ' Only the mode depends on bPresent; the source is forced to 0 and the delay read from the
         ' camera is sent back unchanged.
-        pnPolarity(0) = 0
-        If 0 <> FTIRCamera.FT_SetTrigger(pnMode(0), pnPolarity(0), pnDelay(0)) Then
+        pnSource(0) = 0
+        If 0 <> FTIRCamera.FT_SetTrigger(pnMode(0), pnSource(0), pnDelay(0)) Then
             MessageBox.Show("设置触发参数失败")
             Return
         End If
