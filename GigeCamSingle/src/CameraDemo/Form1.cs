@@ -116,23 +116,23 @@ namespace CameraDemo
         private void InitParamters()
         {
             int[] nPresent = new int[1];
-            int[] nPolarity = new int[1];
             int[] nDelay = new int[1];
-            FTIRCamera.FT_GetStrobe(nPresent, nPolarity, nDelay);        //得到频闪参数
+            int[] nDuration = new int[1];
+            FTIRCamera.FT_GetStrobe(nPresent, nDelay, nDuration);        //得到频闪参数
             // The strobe box shows polarity. SetStrobeFunction writes the box value to both
             // polarity and delay.
-            fStrobe.Text = nPolarity[0].ToString();
+            fStrobe.Text = nDelay[0].ToString();
             FTIRCamera.FT_GetShutter(nPresent);
             fShutter.Text = nPresent[0].ToString();
             FTIRCamera.FT_GetGain(nPresent);                             //从相机获得增益值
             fGain.Text = nPresent[0].ToString();
             FTIRCamera.FT_GetDigitalShift(nPresent);                     //从相机获得数字位移值
             fDigital.Text = nPresent[0].ToString();
-            FTIRCamera.FT_GetTrigger(nPresent, nPolarity, nDelay);       //得到外触发参数
+            FTIRCamera.FT_GetTrigger(nPresent, nDelay, nDuration);       //得到外触发参数
             // Trigger is forced off while keeping the camera's polarity and delay. GetImageInfo then
             // takes bTrigger from the trigger box.
             nPresent[0] = 0;
-            FTIRCamera.FT_SetTrigger(nPresent[0], nPolarity[0], nDelay[0]);
+            FTIRCamera.FT_SetTrigger(nPresent[0], nDelay[0], nDuration[0]);
         }
         //设置AOI
         private void SetAoi(int nWidth, int nHeight)
@@ -300,22 +300,22 @@ namespace CameraDemo
       private void SetStrobeFunction(bool bPresent, int i)
       {
          int[] nPresent = new int[1];
-         int[] nPolarity = new int[1];
          int[] nDelay = new int[1];
+         int[] nDuration = new int[1];
 
-         FTIRCamera.FT_GetStrobe(nPresent,nPolarity,nDelay);        //得到频闪参数
+         FTIRCamera.FT_GetStrobe(nPresent,nDelay,nDuration);        //得到频闪参数
 
-             // The present flag follows bPresent, and the single typed value goes to both polarity
-             // and delay.
+             // The present flag follows bPresent, and the single typed value goes to both delay
+             // and duration.
              nPresent[0] = bPresent?1:0;
-             nPolarity[0] = i;
              nDelay[0] = i;
+             nDuration[0] = i;
 
-         if ( FTIRCamera.FT_SetStrobe(nPresent[0], nPolarity[0], nDelay[0])!= 0 )
+         if ( FTIRCamera.FT_SetStrobe(nPresent[0], nDelay[0], nDuration[0])!= 0 )
             {
              // On failure the box is reloaded with the value the camera still holds.
-             FTIRCamera.FT_GetStrobe(nPresent,nPolarity,nDelay);        //得到频闪参数
-                         fStrobe.Text = nPolarity[0].ToString();
+             FTIRCamera.FT_GetStrobe(nPresent,nDelay,nDuration);        //得到频闪参数
+                         fStrobe.Text = nDelay[0].ToString();
             MessageBox.Show("设置外触发参数失败");
             }
       }
@@ -323,15 +323,15 @@ namespace CameraDemo
       private void SetTriggerFunction(bool bPresent)
       {
          int[] nPresent = new int[1];
-         int[] nPolarity = new int[1];
+         int[] nSource = new int[1];
          int[] nDelay = new int[1];
 
-         FTIRCamera.FT_GetTrigger(nPresent, nPolarity, nDelay);       //得到外触发参数
+         FTIRCamera.FT_GetTrigger(nPresent, nSource, nDelay);       //得到外触发参数
 
 
             nPresent[0] = bPresent?1:0;
-            nPolarity[0] = 0;
-         if ( FTIRCamera.FT_SetTrigger(nPresent[0], nPolarity[0], nDelay[0])!= 0 )
+            nSource[0] = 0;
+         if ( FTIRCamera.FT_SetTrigger(nPresent[0], nSource[0], nDelay[0])!= 0 )
             {
             MessageBox.Show("设置外触发参数失败");
          }
